@@ -1,0 +1,55 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents PanelHeader As System.Windows.Forms.Panel
+    Friend WithEvents PanelHeader2 As System.Windows.Forms.Panel
+    Friend WithEvents PanelBtn1 As System.Windows.Forms.Panel
+    Friend WithEvents LblBtn1 As System.Windows.Forms.Label
+    Friend WithEvents PanelBtn5 As System.Windows.Forms.Panel
+    Friend WithEvents LblBtn5 As System.Windows.Forms.Label
+    Friend WithEvents Panelbtn4 As System.Windows.Forms.Panel
+    Friend WithEvents LblBtn4 As System.Windows.Forms.Label
+    Friend WithEvents PanelBtn3 As System.Windows.Forms.Panel
+    Friend WithEvents LbLBtn3 As System.Windows.Forms.Label
+    Friend WithEvents PanelBtn2 As System.Windows.Forms.Panel
+    Friend WithEvents LblBtn2 As System.Windows.Forms.Label
+    Friend WithEvents PanelBtn7 As System.Windows.Forms.Panel
+    Friend WithEvents LblBtn7 As System.Windows.Forms.Label
+    Friend WithEvents PanelBtn6 As System.Windows.Forms.Panel
+    Friend WithEvents LbLBtn6 As System.Windows.Forms.Label
+    Friend WithEvents PanelLeft As System.Windows.Forms.Panel
+    Friend WithEvents PanelLeftContentDevices As System.Windows.Forms.Panel
+    Friend WithEvents lblVersion As ToolStripStatusLabel
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents lblTime As Label
+    Friend WithEvents lblDate As Label
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents lblLogo As ToolStripStatusLabel
+    Friend WithEvents lblDateSearch As Label
+    Friend WithEvents dtpFrom As DateTimePicker
+    Friend WithEvents dtpTo As DateTimePicker
+    Friend WithEvents tbReference As TextBox
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents PanelLeftContentReports As Panel
+    Friend WithEvents lblReferenceSearch As Label
+    Friend WithEvents PanelHeaderMenu As Panel
+    Friend WithEvents PanelHeaderMenu1 As Panel
+    Friend WithEvents PanelHeaderMenu6 As Panel
+    Friend WithEvents lblMenu6 As Label
+    Friend WithEvents PanelHeaderMenu5 As Panel
+    Friend WithEvents lblMenu5 As Label
+    Friend WithEvents PanelHeaderMenu4 As Panel
+    Friend WithEvents lblMenu4 As Label
+    Friend WithEvents PanelHeaderMenu3 As Panel
+    Friend WithEvents lblMenu3 As Label
+    Friend WithEvents PanelHeaderMenu2 As Panel
+    Friend WithEvents lblMenu2 As Label
+    Friend WithEvents lblMenu1 As Label
+    Friend WithEvents PanelLeftContent As Panel
+    Friend WithEvents btnPrint As Button
+    Friend WithEvents lblFSTime As Label
+End Class

@@ -1,0 +1,579 @@
+Partial Public Class FormMain
+    Inherits System.Windows.Forms.Form
+    Implements IMessageFilter
+
+    Dim devicelabels As List(Of Label)
+    Dim deviceIDLabels As List(Of Label)
+    Public MdiDevices As FormDevice
+    Public MdiReports As FormReport
+    Public MdiProcess As FormProcess
+    Private DateFrom As DateTime
+    Private DateTo As DateTime
+
+    Dim fullscreen As Boolean
+    Dim refpb As Label
+    Dim ref2pb As Label
+    Dim codepb As Label
+
+    Private Sub ref2pb_Click(sender As Object, e As EventArgs)
+        tbReference2.Select()
+    End Sub
+    Private Sub codepb_Click(sender As Object, e As EventArgs)
+        tbCodeValue.Select()
+    End Sub
+
+    Sub CreateDeviceLabels()
+        Dim lbl As Label
+
+        ' The order matters: a height below 750 overrides the 850 step. The results are 30, 25 or
+        ' 20 pixels.
+        Dim lheight As Integer = 30
+        If Me.Height < 850 Then lheight = 25
+        If Me.Height < 750 Then lheight = 20
+
+        ' Handlers are removed before the labels are dropped, so rebuilding can be repeated
+        ' without old labels still calling DeviceLabels_Click.
+        For Each lbl In devicelabels
+            RemoveHandler lbl.Click, AddressOf DeviceLabels_Click
+            PanelLeftContentDevices.Controls.Remove(lbl)
+        Next
+        devicelabels.Clear()
+
+        For Each lbl In deviceIDLabels
+            PanelLeftContentDevices.Controls.Remove(lbl)
+        Next
+        deviceIDLabels.Clear()
+
+        Dim cnt As Integer = ModSQL.dtDevices.Rows.Count
+
+        ' 5 px top margin, one row of lheight + 3 for every row in dtDevices (not only typ 1),
+        ' plus 3 px. For example, 10 rows at 30 px give 5 + 330 + 3 = 338.
+        PanelLeftContentDevices.Height = 5 + (cnt * (lheight + 3)) + 3
+
+        Dim i As Integer = 0
+
+        ' Only typ 1 rows get labels. i counts only those rows, so rows stack without gaps.
+        For Each dr In ModSQL.dtDevices.Rows
+            If dr("typ") = 1 Then
+                lbl = New Label
+                devicelabels.Add(lbl)
+                PanelLeftContentDevices.Controls.Add(lbl)
+
+                ' The name label starts after the ID square: left 10 + width lheight + 3 px gap.
+                lbl.Left = lheight + 13
+                lbl.Top = 5 + ((lheight + 3) * i)
+                lbl.Width = 217
+                lbl.Height = lheight
+                lbl.Font = myColor.Font12
+                lbl.TextAlign = ContentAlignment.MiddleCenter
+                lbl.Tag = dr("Id")
+                lbl.Text = dr("name")
+                lbl.ForeColor = Color.White
+                If dr("active") = 1 Then
+                    lbl.ForeColor = myColor.LabelSelectForeColor
+                    lbl.BackColor = myColor.LabelSelectBackColor
+                Else
+                    lbl.ForeColor = myColor.LabelNoSelectForeColor
+                    lbl.BackColor = myColor.LabelNoSelectBackColor
+                End If
+
+                AddHandler lbl.Click, AddressOf DeviceLabels_Click
+
+                lbl = New Label
+                deviceIDLabels.Add(lbl)
+                PanelLeftContentDevices.Controls.Add(lbl)
+                lbl.BringToFront()
+
+                lbl.Left = 10
+                lbl.Top = 5 + ((lheight + 3) * i)
+                lbl.Width = lheight
+                lbl.Height = lheight
+
+                lbl.Font = myColor.Font12
+                lbl.TextAlign = ContentAlignment.MiddleCenter
+                lbl.Tag = dr("Id")
+                lbl.Text = dr("Id").ToString
+                lbl.ForeColor = Color.White
+                lbl.BackColor = Color.Transparent
+                ' The highlighted colours are used only when both dbactive and active are 1.
+                ' UpdateDeviceLabels later passes True for every status.
+                If dr("dbactive") = 1 And dr("active") = 1 Then
+                    lbl.ForeColor = GetDeviceForeColor(1, True)
+                    lbl.BackColor = GetDeviceBackColor(1, True)
+                Else
+                    lbl.ForeColor = GetDeviceForeColor(dr("dbactive"), False)
+                    lbl.BackColor = GetDeviceBackColor(dr("dbactive"), False)
+                End If
+
+                i = i + 1
+            End If
+        Next
+    End Sub
+
+    Sub UpdateDeviceLabels()
+        For Each lbl In devicelabels
+            ' Labels no longer in the panel, or whose device row is not found, keep their colours.
+            If PanelLeftContentDevices.Controls.Contains(lbl) Then
+                Dim dr As DataRow = ModSQL.GetDeviceRow(lbl.Tag)
+                If Not IsNothing(dr) Then
+                    If dr("active") = 1 Then
+                        lbl.ForeColor = myColor.LabelSelectForeColor
+                        lbl.BackColor = myColor.LabelSelectBackColor
+                    Else
+                        lbl.ForeColor = myColor.LabelNoSelectForeColor
+                        lbl.BackColor = myColor.LabelNoSelectBackColor
+                    End If
+                End If
+            End If
+        Next
+        For Each lbl In deviceIDLabels
+            If PanelLeftContentDevices.Controls.Contains(lbl) Then
+                Dim dr As DataRow = ModSQL.GetDeviceRow(lbl.Tag)
+                If Not IsNothing(dr) Then
+                    ' A DBNull status is shown as status 0.
+                    If dr("dbactive") IsNot DBNull.Value Then
+                        Dim status As Integer = dr("dbactive")
+                        lbl.ForeColor = GetDeviceForeColor(status, True)
+                        lbl.BackColor = GetDeviceBackColor(status, True)
+                    Else
+                        lbl.ForeColor = GetDeviceForeColor(0, True)
+                        lbl.BackColor = GetDeviceBackColor(0, True)
+                    End If
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The order matters: toggle the state, refresh the device view, recolour, reload the device
+    ''' list for the current view. Then mark both filters unfiltered so the next search reloads.
+    ''' </summary>
+    Private Sub DeviceLabels_Click(sender As Object, e As EventArgs)
+        Dim lbl As Label = sender
+        ChangeDeviceStatus(lbl.Tag)
+        MdiDevices.UpdateDevice(lbl.Tag)
+        UpdateDeviceLabels()
+        If ViewState = MainFormView.Process Then
+            ModSQL.UpdateDeviceList(ModSQL.ProcessDevices)
+        Else
+            ModSQL.UpdateDeviceList(ModSQL.ReportDevices)
+        End If
+        ReportFilter.Filtered = False
+        AnalysisFilter.Filtered = False
+    End Sub
+
+    ''' <summary>
+    ''' Toggles: active 0 becomes active, any other value becomes inactive. An unknown id changes
+    ''' nothing.
+    ''' </summary>
+    Sub ChangeDeviceStatus(id As Integer)
+        For Each dr In ModSQL.dtDevices.Rows
+            If dr("id") = id Then
+                If dr("active") = 0 Then
+                    ModSQL.SetDeviceActive(id, True)
+                Else
+                    ModSQL.SetDeviceActive(id, False)
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Every labelled device not in Devices is switched off.
+    ''' </summary>
+    Sub SetDevicesActive(Devices As List(Of Integer))
+        For Each lbl In devicelabels
+            If Devices.Contains(lbl.Tag) Then
+                ModSQL.SetDeviceActive(lbl.Tag, True)
+            Else
+                ModSQL.SetDeviceActive(lbl.Tag, False)
+            End If
+        Next
+        UpdateDeviceLabels()
+    End Sub
+
+    Private Sub FormMain_Shown(sender As Object, e As EventArgs)
+        Me.Location = New Point(0, 0)
+        WindowState = FormWindowState.Maximized
+        ' Lets the maximised layout finish before the start view opens.
+        Application.DoEvents()
+        LblBtn_Click(LblBtn7, EventArgs.Empty)
+    End Sub
+
+    Private Sub FormMain_Resize(sender As Object, e As EventArgs)
+        MdiChildResize()
+    End Sub
+
+    Private Sub FormMain_ResizeBegin(sender As Object, e As EventArgs)
+    End Sub
+
+    Private Sub FormMain_ResizeEnd(sender As Object, e As EventArgs)
+    End Sub
+
+    Private Sub FormMain_SizeChanged(sender As Object, e As EventArgs)
+    End Sub
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        Dim timePart As Integer
+        timePart = Now.Second Mod 5
+        lblDate.Text = Now.ToString("d", gci)
+        lblFSDate.Text = lblDate.Text
+        lblTime.Text = Now.ToString("t", gci)
+        lblFSTime.Text = lblTime.Text
+
+        ' An IdleTimeout of 0 or less turns off the automatic exit.
+        If CInt(DateDiff(DateInterval.Second, IdleTime, Now)) > IdleTimeout And IdleTimeout > 0 Then
+            Application.Exit()
+        End If
+
+        Select Case ViewState
+            Case MainFormView.Process, MainFormView.Devices, MainFormView.Reports, MainFormView.Analyses
+                ' Sync runs only in these four views. A SyncTimeout of 0 or less turns it off.
+                If SyncTimeout > 0 AndAlso CInt(DateDiff(DateInterval.Second, SyncTime, Now)) > SyncTimeout Then
+                    ModSync.SyncDevices()
+                    SyncTime = Now
+                End If
+            Case Else
+        End Select
+
+        ' Unlike sync, the device scan has no off value and runs in every view.
+        If CInt(DateDiff(DateInterval.Second, ConnTime, Now)) > ConnTimeout Then
+            MdiDevices.ScanDevices()
+            ConnTime = Now
+        End If
+
+        If ViewState = MainFormView.Chart Then
+            ' Fires on every tick that lands on a second divisible by 5.
+            If Now.Second Mod 5 = 0 Then
+                LblBtn_Click(LblBtn1, EventArgs.Empty)
+            End If
+        End If
+
+        If ViewState = MainFormView.Process Then
+            ' ProcessTime is reset even when ViewVerify is off, so the wait always restarts.
+            If DateDiff(DateInterval.Second, ProcessTime, Now) >= ProcessTimeout Then
+                ProcessTime = Now
+                If MdiProcess.ViewVerify Then
+                    btnSearch_Click(Nothing, EventArgs.Empty)
+                End If
+            End If
+        End If
+
+        If ViewState = MainFormView.Reports Then
+            ' No reload while RichTextBox1 is the active control.
+            If MdiReports.ActiveControl IsNot MdiReports.RichTextBox1 AndAlso ReportsReload And ReportsTimeout > 0 Then
+                If DateDiff(DateInterval.Second, ReportsTime, Now) >= ReportsTimeout Then
+                    ReportsTime = Now
+                    ' The current report selection is stored before the search runs.
+                    ReportsTimeDeviceId = ReportDeviceID
+                    ReportsTimeId = ReportID
+                    btnSearch_Click(Nothing, EventArgs.Empty)
+                End If
+            End If
+        End If
+        ' Label colours follow the device table on every tick.
+        UpdateDeviceLabels()
+    End Sub
+
+    Private Sub DateTimePicker1_ValueChanged(sender As Object, e As EventArgs) Handles dtpFrom.ValueChanged
+        ' The start date is cut to midnight, so any time of day the picker holds is ignored.
+        DateFrom = dtpFrom.Value.Date
+        Select Case ViewState
+            Case MainFormView.Reports
+                ReportFilter.DateFrom = DateFrom
+            Case MainFormView.Analyses
+                ReportFilter.DateFrom = DateFrom
+            Case MainFormView.Process
+                ProcessFilter.DateFrom = DateFrom
+            Case MainFormView.Users, MainFormView.Devices, MainFormView.Settings, MainFormView.Toolbox
+                DeviceFilter.DateFrom = DateFrom
+        End Select
+    End Sub
+
+    Private Sub DateTimePicker2_ValueChanged(sender As Object, e As EventArgs) Handles dtpTo.ValueChanged
+        ' The end date is the last second of the picked day, so day D becomes D 23:59:59 and the
+        ' whole day falls inside the range.
+        DateTo = dtpTo.Value.Date.AddDays(1).AddSeconds(-1)
+        Select Case ViewState
+            Case MainFormView.Reports
+                ReportFilter.DateTo = DateTo
+            Case MainFormView.Analyses
+                ReportFilter.DateTo = DateTo
+            Case MainFormView.Process
+                ProcessFilter.DateTo = DateTo
+            Case MainFormView.Users, MainFormView.Devices, MainFormView.Settings, MainFormView.Toolbox
+                DeviceFilter.DateTo = DateTo
+        End Select
+    End Sub
+
+    Sub SelectAllFilter()
+
+    End Sub
+
+    ''' <summary>
+    ''' The placeholder label is added only once and centred inside the text box. For example, (23 -
+    ''' 15) / 2 = 4 px from the top.
+    ''' </summary>
+    Private Sub TbBgAdd(ByRef tb As TextBox, ByRef pb As Label)
+        If Not tb.Controls.Contains(pb) Then
+            tb.Controls.Add(pb)
+            pb.Top = (tb.Height - pb.Height) / 2
+            pb.Left = (tb.Width - pb.Width) / 2
+        End If
+    End Sub
+
+    Private Sub TbBgRemove(ByRef tb As TextBox, ByRef pb As Label)
+        If tb.Controls.Contains(pb) Then
+            tb.Controls.Remove(pb)
+        End If
+    End Sub
+
+    Sub SetFormFilter(RefFilter As FilterSet)
+        If RefFilter.Reference.Length > 0 Then
+            tbReference.Text = RefFilter.Reference
+            TbBgRemove(tbReference, refpb)
+        Else
+            tbReference.Text = ""
+            TbBgAdd(tbReference, refpb)
+        End If
+        If RefFilter.Reference2.Length > 0 Then
+            tbReference2.Text = RefFilter.Reference2
+            TbBgRemove(tbReference2, ref2pb)
+        Else
+            tbReference2.Text = ""
+            TbBgAdd(tbReference2, ref2pb)
+        End If
+        If RefFilter.CodeValue.Length > 0 Then
+            tbCodeValue.Text = RefFilter.CodeValue
+            TbBgRemove(tbCodeValue, codepb)
+        Else
+            tbCodeValue.Text = ""
+            TbBgAdd(tbCodeValue, codepb)
+        End If
+
+        ' Setting a picker raises its ValueChanged handler, which writes into the filter of the
+        ' current view. The fields are then set straight from RefFilter, so DateTo keeps
+        ' RefFilter.DateTo as given rather than the end-of-day value the handler computes.
+        dtpFrom.Value = RefFilter.DateFrom
+        DateFrom = RefFilter.DateFrom
+        dtpTo.Value = RefFilter.DateTo
+        DateTo = RefFilter.DateTo
+        ' Marks the filter unfiltered so the next search runs again with these values.
+        RefFilter.Filtered = False
+    End Sub
+
+    ''' <summary>
+    ''' filterfield 0, 1 and 2 mean reference, second reference and code value. In Reports and
+    ''' Analyses both filters are kept equal.
+    ''' </summary>
+    Sub SetFilterSet(filterfield As Integer)
+        Select Case ViewState
+            Case MainFormView.Analyses, MainFormView.Reports
+                Select Case filterfield
+                    Case 0 'Ref
+                        ReportFilter.Reference = ReportReference
+                        AnalysisFilter.Reference = ReportReference
+                    Case 1
+                        ReportFilter.Reference2 = ReportReference2
+                        AnalysisFilter.Reference2 = ReportReference2
+                    Case 2
+                        ReportFilter.CodeValue = CodeValue
+                        AnalysisFilter.CodeValue = CodeValue
+                End Select
+
+            Case MainFormView.Process
+                Select Case filterfield
+                    Case 0 'Ref
+                        ' In Process view only the reference is used; the other two fields are
+                        ' cleared.
+                        ProcessFilter.Reference = ReportReference
+                        ProcessFilter.Reference2 = ""
+                        ProcessFilter.CodeValue = ""
+                End Select
+                ' Restarts the validation timer that tbReference_Enter stops.
+                If MdiProcess.ViewValidate Then
+                    MdiProcess.TimerValidate.Start()
+                End If
+        End Select
+    End Sub
+
+    Private Sub tbReference_DoubleClick(sender As Object, e As EventArgs) Handles tbReference.DoubleClick
+        If ViewState = MainFormView.Process Then
+            ' Only the text changes here. The filter is updated when the box loses focus.
+            tbReference.Text = ReportIDReference
+        End If
+    End Sub
+
+    Private Sub tbReference_Enter(sender As Object, e As EventArgs) Handles tbReference.Enter
+        MdiProcess.TimerValidate.Stop()
+
+        If tbReference.Text = "" Then
+            TbBgRemove(tbReference, refpb)
+            ReportReference = ""
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' ReportReference has to be set before SetFilterSet(0), which copies it into ProcessFilter.
+    ''' ProcessReference then reads ProcessFilter.
+    ''' </summary>
+    Private Sub tbReference_Leave(sender As Object, e As EventArgs) Handles tbReference.Leave
+        If tbReference.Text = "" Then
+            TbBgAdd(tbReference, refpb)
+            ReportReference = ""
+        Else
+            ReportReference = tbReference.Text
+        End If
+
+        SetFilterSet(0)
+
+        If ViewState = MainFormView.Process Then
+            ProcessReference()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Gathers every matching reference from reports and scanners. If more than one distinct
+    ''' reference is found, the user picks one.
+    ''' </summary>
+    Private Sub ProcessReference()
+        MdiProcess.TimerValidate.Stop()
+        MdiProcess.ChartClear()
+        MdiProcess.ChartValidateInit()
+
+        If ProcessFilter.Reference.Length > 0 Then
+            Dim dt As DataTable = ModSQL.LoadReportReferences(ProcessFilter.Reference)
+            ModSQL.ProcessValidators.Clear()
+
+            For Each dr In ModSQL.dtScanners.Rows
+                Dim drs As DataTable = ModSQL.LoadScannerReferences(ProcessFilter.Reference, dr)
+                If drs IsNot Nothing Then
+                    ' Only scanners that return at least one row are recorded as validators. A
+                    ' scanner returning Nothing is skipped entirely.
+                    If drs.Rows.Count > 0 Then ModSQL.ProcessValidators.Add(dr("id"))
+                    dt.Merge(drs)
+                End If
+            Next
+
+            dt.DefaultView.Sort = "Reference ASC"
+            ' Distinct, sorted list of references, one row each.
+            Dim dtref = dt.DefaultView.ToTable(True, "Reference")
+            If dtref.Rows.Count > 1 Then
+                Using msg As New FormReferenceDialog(My.Resources.Resources.ReferenceOptionMessage, My.Resources.Resources.ReferenceOptionTitle, MessageBoxButtons.OK, dtref)
+                    If msg.ShowDialog(Me) = DialogResult.OK Then
+                        ' OptionSelected counts from 1. Zero keeps the typed text as a pattern. If
+                        ' the dialog is not confirmed, ExactReference keeps its previous value.
+                        If msg.OptionSelected > 0 Then
+                            MdiProcess.ExactReference = True
+                            ProcessFilter.Reference = dtref.Rows(msg.OptionSelected - 1)("Reference")
+                            tbReference.Text = ProcessFilter.Reference
+                        Else
+                            MdiProcess.ExactReference = False 'use reference as is, LIKE 
+                        End If
+                    End If
+                End Using
+            Else
+                MdiProcess.ExactReference = True 'exact match
+            End If
+
+            MdiProcess.lblHeaderRefVal.Text = ProcessFilter.Reference
+            ToolStripStatusLabel1.Text = My.Resources.Resources.WaitDataInfo
+            If ProcessFilter.ReferenceChanged Then
+                MdiProcess.DeviceVerify = 0
+            End If
+
+            ' No match at all still takes the exact-match path above, but the header shows the
+            ' not-found message.
+            If dtref.Rows.Count = 0 Then
+                MdiProcess.lblHeaderRefVal.Text = My.Resources.Resources.ProcessNoReference & " : " & ProcessFilter.Reference
+            End If
+        End If
+
+        ' Reset even when the reference is empty.
+        ValidateOldCount = 0
+
+        If MdiProcess.ViewValidate Then
+            ProcessValidateRedraw()
+        End If
+    End Sub
+
+    Private Sub tbReference_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbReference.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True 'this will "eat" the keypress
+            ' Moving focus to the button first fires the text box's Leave handler, so the typed
+            ' value is stored in the filter before the click runs the search.
+            btnSearch.Select()
+            btnSearch.PerformClick()
+        End If
+    End Sub
+
+    Private Sub tbReference_TextChanged(sender As Object, e As EventArgs) Handles tbReference.TextChanged
+    End Sub
+
+    Private Sub tbReference2_Enter(sender As Object, e As EventArgs) Handles tbReference2.Enter
+        If tbReference2.Text = "" Then
+            TbBgRemove(tbReference2, ref2pb)
+            ReportReference2 = ""
+        End If
+    End Sub
+
+    Private Sub tbReference2_Leave(sender As Object, e As EventArgs) Handles tbReference2.Leave
+        If tbReference2.Text = "" Then
+            TbBgAdd(tbReference2, ref2pb)
+            ReportReference2 = ""
+        Else
+            ReportReference2 = tbReference2.Text
+        End If
+
+        SetFilterSet(1)
+    End Sub
+    Private Sub tbReference2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbReference2.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True 'this will "eat" the keypress
+            btnSearch.Select()
+            btnSearch.PerformClick()
+        End If
+    End Sub
+
+    Private Sub tbCodeValue_Enter(sender As Object, e As EventArgs) Handles tbCodeValue.Enter
+        If tbCodeValue.Text = "" Then
+            TbBgRemove(tbCodeValue, codepb)
+            CodeValue = ""
+        End If
+    End Sub
+
+    Private Sub tbCodeValue_Leave(sender As Object, e As EventArgs) Handles tbCodeValue.Leave
+        If tbCodeValue.Text = "" Then
+            TbBgAdd(tbCodeValue, codepb)
+            CodeValue = ""
+        Else
+            CodeValue = tbCodeValue.Text
+        End If
+
+        SetFilterSet(2)
+    End Sub
+    Private Sub tbCodeValue_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbCodeValue.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True 'this will "eat" the keypress
+            btnSearch.Select()
+            btnSearch.PerformClick()
+        End If
+    End Sub
+
+    Private Sub FullScreenToggle(FullScreenState As Boolean)
+        If FullScreenState Then
+            PanelHeader2.Visible = False
+            PanelLeft.Visible = False
+            lblFSDate.Visible = True
+            lblFSTime.Visible = True
+            btnFullscreen.Visible = False
+        Else
+            PanelHeader2.Visible = True
+            PanelLeft.Visible = True
+            lblFSDate.Visible = False
+            lblFSTime.Visible = False
+            btnFullscreen.Visible = False
+        End If
+        fullscreen = FullScreenState
+    End Sub
+End Class

@@ -1,0 +1,7 @@
+''' <summary>
+''' Layout, animated image and message label come from the designer file.
+''' </summary>
+Public Class FormWaitDialog
+
+
+End Class
