@@ -241,8 +241,8 @@ Public Class FormGS1
 
                 dt = LoadXPSRtf(1, 1, ToolBoxState, 1, MyMenu.Tag)
                 If dt.Rows.Count = 1 Then
-                    If Not Convert.IsDBNull(dt(0)("xpstext")) Then
-                        RichTextBox1.Rtf = dt(0)("xpstext")
+                    If Not Convert.IsDBNull(dt.Rows(0)("xpstext")) Then
+                        RichTextBox1.Rtf = dt.Rows(0)("xpstext")
                     End If
                 End If
             End If

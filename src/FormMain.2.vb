@@ -110,7 +110,7 @@ Partial Public Class FormMain
                         ' only redraws.
                         MdiProcess.ViewVerify = Not MdiProcess.ViewVerify
                         SetLabelCheckBox(lblMenu1, MdiProcess.ViewVerify)
-                        ChartClear()
+                        MdiProcess.ChartClear()
                         MdiProcess.redraw()
                         If MdiProcess.ViewVerify Then
                             btnSearch_Click(Nothing, EventArgs.Empty)
@@ -416,7 +416,7 @@ Partial Public Class FormMain
         End If
         ' License release and logout run only once the close is certain, so a cancelled close
         ' keeps both.
-        If licensed Then
+        If License.licensed Then
             FreeLicense(modGlobal.license)
             FreeConsole()
         End If
@@ -431,8 +431,8 @@ Partial Public Class FormMain
         ' Text is shown only when exactly one row matches. With no row, several rows or a null
         ' text, the box stays empty.
         If DTGS1SubMenu.Rows.Count = 1 Then
-            If Not Convert.IsDBNull(DTGS1SubMenu(0).Item("xpstext")) Then
-                MdiGS1.RichTextBox1.Rtf = CType(DTGS1SubMenu(0).Item("xpstext"), String)
+            If Not Convert.IsDBNull(DTGS1SubMenu.Rows(0).Item("xpstext")) Then
+                MdiGS1.RichTextBox1.Rtf = CType(DTGS1SubMenu.Rows(0).Item("xpstext"), String)
             End If
         End If
     End Sub

@@ -7,6 +7,12 @@ Partial Public Class FormMain
     Public MdiDevices As FormDevice
     Public MdiReports As FormReport
     Public MdiProcess As FormProcess
+    Public MdiAnalysis As FormAnalysis
+    Public MdiGS1 As FormGS1
+    Public MdiCodeWidth As FormCodeWidth
+    Public WaitDialog As FormWaitDialog
+    Private mdiClientControl As MdiClient
+    Private vReference, vReportId, LclTime, OverallGrade, ChartChanged As Boolean
     Private DateFrom As DateTime
     Private DateTo As DateTime
 
@@ -575,5 +581,196 @@ Partial Public Class FormMain
             btnFullscreen.Visible = False
         End If
         fullscreen = FullScreenState
+    End Sub
+
+    ''' <summary>
+    ''' Session start: the INI login names the user, the licence is checked (demo mode without
+    ''' one), then devices, labels, products, the GS1 sub-menu and the views are made.
+    ''' </summary>
+    Private Sub FormMain_Load(sender As Object, e As EventArgs)
+        devicelabels = New List(Of Label)
+        deviceIDLabels = New List(Of Label)
+        Gs1SubMenu = New List(Of CheckBox)
+        refpb = New Label With {.Text = My.Resources.LVReportRef, .AutoSize = True, .ForeColor = Color.Gray, .BackColor = Color.White}
+        ref2pb = New Label With {.Text = My.Resources.SearchReference2, .AutoSize = True, .ForeColor = Color.Gray, .BackColor = Color.White}
+        codepb = New Label With {.Text = My.Resources.SearchCodevalue, .AutoSize = True, .ForeColor = Color.Gray, .BackColor = Color.White}
+        AddHandler refpb.Click, Sub() tbReference.Select()
+        AddHandler ref2pb.Click, AddressOf ref2pb_Click
+        AddHandler codepb.Click, AddressOf codepb_Click
+
+        Dim users As DataRow() = dtusers.Select("Login = '" & strLogin.Replace("'", "''") & "'")
+        If users.Length = 0 Then
+            MsgBox(My.Resources.EditNotAllowed & Environment.NewLine & strLogin, MsgBoxStyle.Critical, My.Resources.mainTitle)
+            Close()
+            Exit Sub
+        End If
+        userid = users(0)("Id")
+        isadmin = (users(0)("Account") = 1)
+        logined = True
+        lblUser.Text = users(0)("Name").ToString
+        LogAdd("User", "Login")
+
+        License.licensed = LicenseCheck()
+        bDemo = Not License.licensed
+        Text = If(bDemo, My.Resources.mainTitleDemo, My.Resources.mainTitle)
+        lblDemo.Visible = bDemo
+
+        ModSQL.LoadDevices()
+        ModSQL.UpdateDeviceList(ModSQL.ReportDevices)
+        ModSQL.UpdateDeviceList(ModSQL.ProcessDevices)
+        CreateDeviceLabels()
+        ModSQL.LoadProducts()
+        GS1SubMenuCreate()
+
+        MdiDevices = New FormDevice
+        MdiReports = New FormReport
+        MdiProcess = New FormProcess
+        MdiSettings = New FormSettings
+        MdiAnalysis = New FormAnalysis
+        MdiGS1 = New FormGS1
+        MdiCodeWidth = New FormCodeWidth
+        For Each child As Form In New Form() {MdiDevices, MdiReports, MdiProcess, MdiSettings, MdiAnalysis, MdiGS1, MdiCodeWidth}
+            child.MdiParent = Me
+            child.FormBorderStyle = FormBorderStyle.None
+        Next
+
+        Application.AddMessageFilter(Me)
+        IdleTime = Now
+        Timer1.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Handler of the header buttons LblBtn1 to LblBtn8: Chart, Reports, Analyses, Devices, Users
+    ''' (logout), Settings, Toolbox, Process. Sets the view, its filter, left panels and menu.
+    ''' </summary>
+    Private Sub LblBtn_Click(sender As Object, e As EventArgs) Handles LblBtn1.Click, LblBtn2.Click, LbLBtn3.Click, LblBtn4.Click, LblBtn5.Click, LbLBtn6.Click, LblBtn7.Click, LblBtn8.Click
+        Dim buttons As Label() = {LblBtn1, LblBtn2, LbLBtn3, LblBtn4, LblBtn5, LbLBtn6, LblBtn7, LblBtn8}
+        Dim views As MainFormView() = {MainFormView.Chart, MainFormView.Reports, MainFormView.Analyses, MainFormView.Devices,
+                                       MainFormView.Users, MainFormView.Settings, MainFormView.Toolbox, MainFormView.Process}
+        Dim index As Integer = Array.IndexOf(buttons, sender)
+        If index < 0 Then Exit Sub
+        If views(index) = MainFormView.Users Then
+            Close()
+            Exit Sub
+        End If
+        ViewState = views(index)
+        For i As Integer = 0 To buttons.Length - 1
+            SetLabelCheckBox(buttons(i), i = index)
+        Next
+        lblFormCaption.Text = buttons(index).Text
+
+        Dim search As Boolean = (ViewState = MainFormView.Reports Or ViewState = MainFormView.Analyses Or ViewState = MainFormView.Process)
+        PanelLeftContentDevices.Visible = (ViewState <> MainFormView.Toolbox And ViewState <> MainFormView.Settings)
+        PanelLeftContentReports.Visible = search Or ViewState = MainFormView.Devices
+        tbReference.Visible = search
+        tbReference2.Visible = search And ViewState <> MainFormView.Process
+        tbCodeValue.Visible = tbReference2.Visible
+        lblReferenceSearch.Visible = search
+        btnSearch.Visible = search
+        btnPrint.Visible = search
+        btnExport.Visible = (ViewState = MainFormView.Analyses)
+        PanelLeftContentInfo.Visible = (ViewState = MainFormView.Settings)
+        PanelLeftContentToolBox.Visible = (ViewState = MainFormView.Toolbox)
+        Select Case ViewState
+            Case MainFormView.Reports
+                SetFormFilter(ReportFilter)
+            Case MainFormView.Analyses
+                SetFormFilter(AnalysisFilter)
+            Case MainFormView.Process
+                SetFormFilter(ProcessFilter)
+            Case Else
+                SetFormFilter(DeviceFilter)
+        End Select
+
+        Dim tips As New Dictionary(Of Integer, String)
+        Dim checks As New Dictionary(Of Integer, Boolean)
+        Select Case ViewState
+            Case MainFormView.Chart
+                tips = New Dictionary(Of Integer, String) From {{1, My.Resources.TooltipResource.MainMenu1}, {2, My.Resources.TooltipResource.MainMenu2}, {3, My.Resources.TooltipResource.MainMenu3},
+                    {4, My.Resources.TooltipResource.MainMenu4}, {5, My.Resources.TooltipResource.MainMenu5}, {6, My.Resources.TooltipResource.MainMenu6}}
+                checks = New Dictionary(Of Integer, Boolean) From {{1, trendall}, {2, trend1}, {3, trend30}, {4, trend365}, {5, trendNR}}
+            Case MainFormView.Reports
+                tips = New Dictionary(Of Integer, String) From {{1, My.Resources.TooltipResource.ReportMenu1}, {2, My.Resources.TooltipResource.ReportMenu2}, {3, My.Resources.TooltipResource.ReportMenu3},
+                    {4, My.Resources.TooltipResource.ReportMenu4}, {5, My.Resources.TooltipResource.ReportMenu5}}
+                checks = New Dictionary(Of Integer, Boolean) From {{1, ReportAnsi.NR}, {2, MeasureError}, {3, ReportShowGrades}, {4, ReportsReload}, {5, ReportsProducts}}
+            Case MainFormView.Analyses
+                tips = New Dictionary(Of Integer, String) From {{1, My.Resources.TooltipResource.AnalyseMenu1}, {2, My.Resources.TooltipResource.ReportMenu2}, {3, My.Resources.TooltipResource.AnalyseMenu3},
+                    {4, My.Resources.TooltipResource.AnalyseMenu4}, {5, My.Resources.TooltipResource.AnalyseMenu5}, {6, My.Resources.TooltipResource.AnalyseMenu6}}
+                checks = New Dictionary(Of Integer, Boolean) From {{1, AnalysisConfig}, {2, MeasureError}, {3, vReference}, {4, vReportId}, {5, LclTime}, {6, OverallGrade}}
+            Case MainFormView.Devices
+                tips = New Dictionary(Of Integer, String) From {{1, My.Resources.TooltipResource.DeviceMenu1}, {2, My.Resources.TooltipResource.DeviceMenu2}, {5, My.Resources.TooltipResource.DeviceMenu5}}
+                checks = New Dictionary(Of Integer, Boolean) From {{1, True}, {2, True}, {5, True}}
+            Case MainFormView.Process
+                tips = New Dictionary(Of Integer, String) From {{1, My.Resources.TooltipResource.ProcessMenu1}, {2, My.Resources.TooltipResource.ProcessMenu2}, {6, My.Resources.TooltipResource.ProcessMenu6}}
+                checks = New Dictionary(Of Integer, Boolean) From {{1, MdiProcess.ViewVerify}, {2, MdiProcess.ViewValidate}}
+        End Select
+        Dim menus As Label() = {lblMenu1, lblMenu2, lblMenu3, lblMenu4, lblMenu5, lblMenu6}
+        For i As Integer = 1 To 6
+            menus(i - 1).Visible = tips.ContainsKey(i)
+            If tips.ContainsKey(i) Then
+                menus(i - 1).Text = tips(i)
+                menus(i - 1).Image = My.Resources.menu16_white
+                ToolTip1.SetToolTip(menus(i - 1), tips(i))
+                SetLabelCheckBox(menus(i - 1), checks.ContainsKey(i) AndAlso checks(i))
+            End If
+        Next
+
+        For Each child As Form In MdiChildren
+            child.Hide()
+        Next
+        Select Case ViewState
+            Case MainFormView.Reports
+                MdiReports.Show()
+            Case MainFormView.Analyses
+                MdiAnalysis.Show()
+            Case MainFormView.Devices
+                MdiDevices.Show()
+                MdiDevices.Redraw()
+            Case MainFormView.Settings
+                MdiSettings.Show()
+            Case MainFormView.Toolbox
+                If Not (cbCodebreite.Checked Or cbGS1.Checked Or cbProduct.Checked) Then
+                    CodeWidthState = CodeWidthView.ITF
+                    cbCodebreite_Click(cbCodebreite, EventArgs.Empty)
+                Else
+                    ToolBoxChange()
+                End If
+            Case MainFormView.Process
+                MdiProcess.Show()
+                MdiProcess.redraw()
+        End Select
+        MdiChildResize()
+    End Sub
+
+    ''' <summary>The shown view fills the MDI client area.</summary>
+    Public Sub MdiChildResize()
+        If mdiClientControl Is Nothing OrElse MdiChildren Is Nothing Then Exit Sub
+        For Each child As Form In MdiChildren
+            child.SetBounds(0, 0, mdiClientControl.ClientSize.Width - 4, mdiClientControl.ClientSize.Height - 4)
+        Next
+    End Sub
+
+    Sub ShowCodeWidth()
+        MdiCodeWidth.init()
+        MdiCodeWidth.Show()
+        MdiChildResize()
+        MdiCodeWidth.Redraw()
+    End Sub
+
+    Sub ShowGS1()
+        MdiGS1.Show()
+        MdiChildResize()
+        MdiGS1.CreateMenu()
+        MdiGS1.redraw()
+        MdiGS1.MenuActSelect()
+    End Sub
+
+    Public Sub ProcessValidateRedraw()
+    End Sub
+
+    ''' <summary>Saves the program's settings at logout.</summary>
+    Sub SaveSettings()
+        My.Settings.LoginName = strLogin
+        My.Settings.Save()
     End Sub
 End Class

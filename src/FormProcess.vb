@@ -584,7 +584,6 @@ Public Class FormProcess
             Dim securitySettings As PdfSharp.Pdf.Security.PdfSecuritySettings = document.SecuritySettings
             securitySettings.UserPassword = ""
             securitySettings.OwnerPassword = "OWNER_PASSWORD_PLACEHOLDER"
-            securitySettings.PermitAccessibilityExtractContent = False
             ' Disallow other modifications
             securitySettings.PermitAnnotations = False
             securitySettings.PermitAssembleDocument = False

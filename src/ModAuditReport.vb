@@ -54,7 +54,6 @@ Module ModAuditReport
             .UserPassword = ""
             .OwnerPassword = "OWNER_PASSWORD"
 
-            .PermitAccessibilityExtractContent = False
             .PermitAnnotations = False
             .PermitAssembleDocument = False
             .PermitExtractContent = True
@@ -76,7 +75,7 @@ Module ModAuditReport
         Dim brush As New XSolidBrush(XColors.Black)
 
         ' Print LOGO
-        Dim img As XImage = XImage.FromGdiPlusImage(My.Resources.LogoCQMAS_Flat)
+        Dim img As XImage = ToXImage(My.Resources.LogoCQMAS_Flat)
         gfx.DrawImage(img, BorderLeft, 45.33328,
                       70, 70 * img.PixelHeight / img.PixelWidth)
 
@@ -86,8 +85,8 @@ Module ModAuditReport
 
         'AppLogo 
         Dim logo As System.Drawing.Image = AppLogoPrint
-        img = XImage.FromGdiPlusImage(logo)
-        gfx.DrawImage(logo, page.Width.Point - 90.66656 - BorderRight, 28.3333, 90.66656, 90.66656 * img.PixelHeight / img.PixelWidth)
+        img = ToXImage(logo)
+        gfx.DrawImage(img, page.Width.Point - 90.66656 - BorderRight, 28.3333, 90.66656, 90.66656 * img.PixelHeight / img.PixelWidth)
 
         YPos = 42.49995
         Dim txt As String = My.Resources.AuditReport
@@ -227,11 +226,11 @@ Module ModAuditReport
             PrintFooter()
         End If
 
-        gfx.DrawLine(New XPen(XColor.FromKnownColor(System.Drawing.KnownColor.LightGray), 0.3), New XPoint(BorderLeft, YPos), New XPoint(page.Width.Point - BorderRight, YPos))
+        gfx.DrawLine(New XPen(XColor.FromKnownColor(XKnownColor.LightGray), 0.3), New XPoint(BorderLeft, YPos), New XPoint(page.Width.Point - BorderRight, YPos))
         mygfx.DrawString(Val1, fontsmall, XBrushes.Black, New XRect(XPos, YPos, 84.9999, LineHeight), XStringFormats.TopLeft)
         mygfx.DrawString(Val2, fontsmall, XBrushes.Black, New XRect(XPos + 84.9999, YPos, 70.83325, LineHeight), XStringFormats.TopLeft)
         If cwidth > 0 Then
-            Dim layout As XTextFormatter = New XTextFormatter(gfx, LineHeight)
+            Dim layout As XTextFormatter = New XTextFormatter(gfx)
             layout.DrawString(txt, fontsmall, XBrushes.Black, New XRect(XPos + 155.83315000000002, YPos, page.Width.Point - 155.83315000000002 - BorderLeft - BorderRight, lcnt * LineHeight))
         Else
             gfx.DrawString(txt, fontsmall, XBrushes.Black, New XRect(XPos + 155.83315000000002, YPos, page.Width.Point - 155.83315000000002 - BorderLeft - BorderRight, LineHeight), XStringFormats.TopLeft)

@@ -394,4 +394,16 @@ Module ModSync
 
     End Function
 
+    ''' <summary>Stores img as the report's thumbnail (PNG) over the caller's open connection.</summary>
+    Public Sub UpdateThumbnail(DeviceID As Integer, ReportID As Integer, img As Image, conn As MySqlConnection)
+        Dim ms As New MemoryStream
+        img.Save(ms, Imaging.ImageFormat.Png)
+        Using cmd As New MySqlCommand("UPDATE Reports SET Thumbnail = @thumb WHERE DeviceID = @dev AND ReportID = @rep", conn)
+            cmd.Parameters.AddWithValue("@thumb", ms.ToArray)
+            cmd.Parameters.AddWithValue("@dev", DeviceID)
+            cmd.Parameters.AddWithValue("@rep", ReportID)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
 End Module

@@ -25,7 +25,7 @@ Module ModValidateReport
     Private Function PdfNewPage(ByRef page As PDFPage, bartyp As SymbologyTyp, pc As Integer, ByRef gfx As XGraphics)
         Dim pb As New XSolidBrush(XColors.Black)
         ' Logo
-        Dim pdfimage As XImage = XImage.FromGdiPlusImage(My.Resources.LogoCQMAS_Flat)
+        Dim pdfimage As XImage = ToXImage(My.Resources.LogoCQMAS_Flat)
         ' The height keeps the logo's aspect ratio at a width of 70 points.
         gfx.DrawImage(pdfimage, BorderLeft, 45.33328, 70, 70 * pdfimage.PixelHeight / pdfimage.PixelWidth)
 
@@ -34,10 +34,10 @@ Module ModValidateReport
 
         ' Customer Logo
         Dim customerlogo As Image = AppLogoPrint
-        pdfimage = XImage.FromGdiPlusImage(customerlogo)
+        pdfimage = ToXImage(customerlogo)
         ' Drawn 3.2 cm wide at 16.9 cm from the left edge. The height uses the pixel ratio read
         ' through pdfimage.
-        gfx.DrawImage(customerlogo, 16.9 * 28.3333, 1 * 28.3333, 3.2 * 28.3333, 3.2 * 28.3333 * pdfimage.PixelHeight / pdfimage.PixelWidth)
+        gfx.DrawImage(pdfimage, 16.9 * 28.3333, 1 * 28.3333, 3.2 * 28.3333, 3.2 * 28.3333 * pdfimage.PixelHeight / pdfimage.PixelWidth)
 
         ' ----------- Name -----------
         YPos = 2.5 * 28.3333
@@ -122,7 +122,7 @@ Module ModValidateReport
         mygfx.DrawString(FormData.lblGradesTitle.Text, ModPdf.fontHeader2bold, XBrushes.Black, New XRect(BorderLeft, 12.13 * 28.3333, page.Width.Point - 2 * BorderLeft, 0.7 * 28.3333), XStringFormats.TopCenter)
 
         ' The bitmap is stretched to the width between the borders and to 9 cm in height.
-        mygfx.DrawImage(PrintValueChart2, BorderLeft, 14 * 28.3333, page.Width.Point - BorderLeft - BorderLeft, 9 * 28.3333)
+        mygfx.DrawImage(ToXImage(PrintValueChart2), BorderLeft, 14 * 28.3333, page.Width.Point - BorderLeft - BorderLeft, 9 * 28.3333)
 
         mygfx.Dispose()
     End Sub
@@ -256,7 +256,7 @@ Module ModValidateReport
             Loop
 
             For vr = 1 To nr
-                mygfx.DrawEllipse(New XSolidBrush(XColor.FromArgb(db_green)), New XRect(_x + (vr - 1) * _w - v / 2, (4 - ValidateValues(vr - 1)) * 20 * 2.83333 + y + 0.3 * 28.3333 - v / 2, v, v))
+                mygfx.DrawEllipse(New XSolidBrush(XColor.FromArgb(db_green.ToArgb)), New XRect(_x + (vr - 1) * _w - v / 2, (4 - ValidateValues(vr - 1)) * 20 * 2.83333 + y + 0.3 * 28.3333 - v / 2, v, v))
                 mvr = ValidateValues(vr - 1)
                 ivr = 1
                 For i = 1 To dvr - 1
@@ -267,9 +267,9 @@ Module ModValidateReport
                 Next
                 mvr = mvr / ivr
                 If (_w > 1) Then
-                    mygfx.DrawLine(New XPen(XColor.FromArgb(myColor.db_lightblue), v), _x + (vr - 1) * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333, _x + vr * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333)
+                    mygfx.DrawLine(New XPen(XColor.FromArgb(myColor.db_lightblue.ToArgb), v), _x + (vr - 1) * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333, _x + vr * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333)
                 Else
-                    mygfx.DrawEllipse(New XSolidBrush(XColor.FromArgb(myColor.db_lightblue)), New XRect(_x + (vr - 1) * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333, v, v))
+                    mygfx.DrawEllipse(New XSolidBrush(XColor.FromArgb(myColor.db_lightblue.ToArgb)), New XRect(_x + (vr - 1) * _w, (4 - mvr) * 20 * 2.83333 + y + 0.3 * 28.3333, v, v))
                 End If
             Next
         End If
@@ -510,7 +510,7 @@ Module ModValidateReport
         Dim barSeries As Series = bar.SeriesCollection.AddSeries()
         barSeries.Name = "A"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.A)})
-        barSeries.FillFormat.Color = ColorA
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorA.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 
@@ -518,7 +518,7 @@ Module ModValidateReport
         barSeries = bar.SeriesCollection.AddSeries()
         barSeries.Name = "B"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.B)})
-        barSeries.FillFormat.Color = ColorB
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorB.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 
@@ -526,7 +526,7 @@ Module ModValidateReport
         barSeries = bar.SeriesCollection.AddSeries()
         barSeries.Name = "C"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.C)})
-        barSeries.FillFormat.Color = ColorC
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorC.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 
@@ -534,7 +534,7 @@ Module ModValidateReport
         barSeries = bar.SeriesCollection.AddSeries()
         barSeries.Name = "D"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.D)})
-        barSeries.FillFormat.Color = ColorD
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorD.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 
@@ -542,7 +542,7 @@ Module ModValidateReport
         barSeries = bar.SeriesCollection.AddSeries()
         barSeries.Name = "F"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.F)})
-        barSeries.FillFormat.Color = ColorF
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorF.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 
@@ -550,7 +550,7 @@ Module ModValidateReport
         barSeries = bar.SeriesCollection.AddSeries()
         barSeries.Name = "NR"
         barSeries.Add(New Double() {ValidateGrades(AnsiGrade.NR)})
-        barSeries.FillFormat.Color = ColorE
+        barSeries.FillFormat.Color = XColor.FromArgb(ColorE.ToArgb)
         barSeries.DataLabel.Font.Color = XColors.Black
         barSeries.DataLabel.Position = DataLabelPosition.OutsideEnd
 

@@ -6,7 +6,6 @@ Imports System.Runtime.InteropServices.WindowsRuntime
 Imports System.Threading
 Imports PdfSharp
 Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
 
 Module modGlobal
     Public vermajor As Integer = 0
@@ -100,9 +99,10 @@ Module modGlobal
     Public ReportShowGrades As Boolean
     Public ReportsReload As Boolean = False
     Public ReportsProducts As Boolean = False
+    Public Show1D As Boolean = True, Show2D As Boolean = True
 
     Public ViewState, ActiveView As MainFormView
-    Const WM_SETREDRAW = 11
+    Public Const WM_SETREDRAW = 11
     Public ValidateMinDate As Date = Now, ValidateMaxDate As Date = Now
     Public ValidateValues As List(Of Single) = New List(Of Single), ValidateErrors As List(Of Single) = New List(Of Single), ValidateCount, ValidateOldCount As Integer
     Public ValidateValuesQuality As Double
@@ -482,6 +482,7 @@ Module modGlobal
             MsgBox(My.Resources.LicenseNotValid, MsgBoxStyle.Critical, My.Resources.LicenseNotFound)
             Exit Function
         End If
+        ltimer = New System.Threading.Timer(AddressOf ltimer_Elapsed, Nothing, LicenseTimeout, -1)
         LicenseCheck = True
     End Function
     Public Sub ltimer_Elapsed(state As Object)
