@@ -200,6 +200,14 @@ Module modGlobal
         My.Settings.ConnectionString = ""
         My.Settings.Item("ConnectionString") = ModSQL.GetDbConn(maindbms, strServer.Trim, strPort.Trim, "", strUser.Trim, strPW.Trim)
         If ModSQL.DBConnect(maindbms) Then
+            If Not ModMSSQL.SchemaExists(strDB) Then
+                If MsgBox(My.Resources.SystemDBCreateQ, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.mainTitle) = MsgBoxResult.Yes Then
+                    ModMSSQL.CreateDB()
+                Else
+                    MsgBox(My.Resources.SystemDBNotFound, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.NoConnect)
+                    Exit Sub
+                End If
+            End If
             My.Settings.Item("ConnectionString") = ModSQL.GetDbConn(maindbms, strServer.Trim, strPort.Trim, strDB.Trim, strUser.Trim, strPW.Trim)
         Else
             MsgBox(My.Resources.SystemDBNoConnect, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, My.Resources.NoConnect)
