@@ -1,0 +1,42 @@
+''' <summary>The start: database made by CreateDB from sqldump.sql, INI read, login, licence check into demo mode, views.</summary>
+<Collection("App")>
+Public Class StartTests
+    Public Sub New(app As AppFixture)
+    End Sub
+
+    <Fact>
+    Public Sub StartCreatesDatabaseLogsInAndRunsInDemoMode()
+        Assert.Equal(AppFixture.DbName, strDB)
+        Assert.Equal("admin", strLogin)
+        Assert.True(ModMSSQL.SchemaExists(AppFixture.DbName))
+        Assert.Equal(82, ModSQL.SQLGetInt("SELECT COUNT(*) FROM ReportParam"))
+        Assert.True(logined)
+        Assert.Equal(1, userid)
+        Assert.True(isadmin)
+        Assert.True(bDemo)
+        Assert.False(License.licensed)
+        Assert.Equal(Global.dashboard.My.Resources.Resources.mainTitleDemo, frmStartup.Text)
+        Assert.True(frmStartup.lblDemo.Visible)
+        Assert.Equal(MainFormView.Toolbox, ViewState)
+        Assert.Equal(1, ModSQL.SQLGetInt("SELECT COUNT(*) FROM dashlog WHERE logaction = 'User' AND msg = 'Login'"))
+        Assert.True(AppFixture.Dialogs.Any(Function(d) d.Contains(Global.dashboard.My.Resources.Resources.SystemDBCreateQ)))
+    End Sub
+
+    <Fact>
+    Public Sub HeaderButtonsSwitchTheView()
+        Dim f As FormMain = frmStartup
+        Dim cases As New List(Of Tuple(Of Label, MainFormView, Form)) From {
+            Tuple.Create(f.LblBtn2, MainFormView.Reports, CType(f.MdiReports, Form)),
+            Tuple.Create(f.LbLBtn3, MainFormView.Analyses, CType(f.MdiAnalysis, Form)),
+            Tuple.Create(f.LblBtn4, MainFormView.Devices, CType(f.MdiDevices, Form)),
+            Tuple.Create(f.LbLBtn6, MainFormView.Settings, CType(f.MdiSettings, Form)),
+            Tuple.Create(f.LblBtn8, MainFormView.Process, CType(f.MdiProcess, Form)),
+            Tuple.Create(f.LblBtn7, MainFormView.Toolbox, CType(f.MdiCodeWidth, Form))}
+        For Each c In cases
+            AppFixture.Click(c.Item1)
+            Assert.Equal(c.Item2, ViewState)
+            Assert.True(c.Item3.Visible, c.Item2.ToString)
+            Assert.Equal(c.Item1.Text, f.lblFormCaption.Text)
+        Next
+    End Sub
+End Class
