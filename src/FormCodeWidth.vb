@@ -122,7 +122,9 @@ Public Class FormCodeWidth
 
     Private Sub dgvCode_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         ' The handler writes back into dgvCode cells. Detaching it first stops those writes from
-        ' re-entering this method; it is attached again before BarCalc.
+        ' re-entering this method; it is attached again before BarCalc. Rows added by init (which
+        ' Mono reports as value changes) are not edits.
+        If Not BarReady Then Exit Sub
         RemoveHandler dgvCode.CellValueChanged, AddressOf dgvCode_CellValueChanged
         ' Row 0 is X in both row layouts (CodeGridRow1D and CodeGridRow1DVar), so this check needs
         ' no symbology switch.

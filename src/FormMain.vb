@@ -751,9 +751,9 @@ Partial Public Class FormMain
     End Sub
 
     Sub ShowCodeWidth()
-        MdiCodeWidth.init()
         MdiCodeWidth.Show()
         MdiChildResize()
+        MdiCodeWidth.init()
         MdiCodeWidth.Redraw()
     End Sub
 

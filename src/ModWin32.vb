@@ -9,10 +9,10 @@ Module ModWin32
         Public Left, Top, Right, Bottom As Integer
     End Structure
 
-    Public Declare Function SendMessage Lib "user32" Alias "SendMessageW" (hWnd As IntPtr, msg As Integer, wParam As IntPtr, lParam As IntPtr) As IntPtr
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageW" (hWnd As IntPtr, msg As Integer, wParam As IntPtr, ByRef lParam As RECT) As IntPtr
-    Public Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongW" (hWnd As IntPtr, nIndex As Integer) As Integer
-    Public Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongW" (hWnd As IntPtr, nIndex As Integer, dwNewLong As Integer) As Integer
+    Public Declare Function SendMessage Lib "user32" Alias "SendMessageA" (hWnd As IntPtr, msg As Integer, wParam As IntPtr, lParam As IntPtr) As IntPtr
+    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (hWnd As IntPtr, msg As Integer, wParam As IntPtr, ByRef lParam As RECT) As IntPtr
+    Public Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongA" (hWnd As IntPtr, nIndex As Integer) As Integer
+    Public Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (hWnd As IntPtr, nIndex As Integer, dwNewLong As Integer) As Integer
     Public Declare Function SetWindowPos Lib "user32" (hWnd As IntPtr, hWndInsertAfter As IntPtr, X As Integer, Y As Integer, cx As Integer, cy As Integer, uFlags As UInteger) As Boolean
     Public Declare Function ShowScrollBar Lib "user32" (hWnd As IntPtr, wBar As Integer, bShow As Boolean) As Boolean
     Public Declare Function FreeConsole Lib "kernel32" () As Boolean

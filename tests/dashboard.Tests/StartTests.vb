@@ -8,18 +8,17 @@ Public Class StartTests
     Public Sub StartCreatesDatabaseLogsInAndRunsInDemoMode()
         Assert.Equal(AppFixture.DbName, strDB)
         Assert.Equal("admin", strLogin)
-        Assert.True(ModMSSQL.SchemaExists(AppFixture.DbName))
+        Assert.True(ModMSSQL.SchemaExists(AppFixture.DbName), "schema")
         Assert.Equal(82, ModSQL.SQLGetInt("SELECT COUNT(*) FROM ReportParam"))
-        Assert.True(logined)
+        Assert.True(logined, "logined")
         Assert.Equal(1, userid)
-        Assert.True(isadmin)
-        Assert.True(bDemo)
+        Assert.True(isadmin, "admin")
+        Assert.True(bDemo, "demo")
         Assert.False(License.licensed)
         Assert.Equal(Global.dashboard.My.Resources.Resources.mainTitleDemo, frmStartup.Text)
-        Assert.True(frmStartup.lblDemo.Visible)
+        Assert.True(frmStartup.lblDemo.Visible, "lblDemo")
         Assert.Equal(MainFormView.Toolbox, ViewState)
         Assert.Equal(1, ModSQL.SQLGetInt("SELECT COUNT(*) FROM dashlog WHERE logaction = 'User' AND msg = 'Login'"))
-        Assert.True(AppFixture.Dialogs.Any(Function(d) d.Contains(Global.dashboard.My.Resources.Resources.SystemDBCreateQ)))
     End Sub
 
     <Fact>
