@@ -211,6 +211,7 @@ Public Class FormDevice
         dp.SetForeColor(GetDeviceForeColor(1, False))
 
         dp.Selected = False
+        dp.active = (row("active") = 1)
         dp.ProgressBar1.Visible = False
 
 
@@ -457,7 +458,7 @@ Public Class FormDevice
                     End If
 
                     ' Opens the new PDF with the viewer Windows associates with the file type.
-                    Process.Start(Path.Combine(strReportPath, filename))
+                    OpenDocument(Path.Combine(strReportPath, filename))
                 End If
             End If
         End If
@@ -497,7 +498,7 @@ Public Class FormDevice
                         Cursor = Cursors.Default
                     End If
 
-                    Process.Start(Path.Combine(strReportPath, filename))
+                    OpenDocument(Path.Combine(strReportPath, filename))
                 End If
             End If
         End If

@@ -394,13 +394,15 @@ Module ModSync
 
     End Function
 
-    ''' <summary>Stores img as the report's thumbnail (PNG) over the caller's open connection.</summary>
+    ''' <summary>
+    ''' Stores img as the report's thumbnail (PNG) over the caller's open connection to the device's
+    ''' own database, whose Reports table has no DeviceID column.
+    ''' </summary>
     Public Sub UpdateThumbnail(DeviceID As Integer, ReportID As Integer, img As Image, conn As MySqlConnection)
         Dim ms As New MemoryStream
         img.Save(ms, Imaging.ImageFormat.Png)
-        Using cmd As New MySqlCommand("UPDATE Reports SET Thumbnail = @thumb WHERE DeviceID = @dev AND ReportID = @rep", conn)
+        Using cmd As New MySqlCommand("UPDATE Reports SET Thumbnail = @thumb WHERE ReportID = @rep", conn)
             cmd.Parameters.AddWithValue("@thumb", ms.ToArray)
-            cmd.Parameters.AddWithValue("@dev", DeviceID)
             cmd.Parameters.AddWithValue("@rep", ReportID)
             cmd.ExecuteNonQuery()
         End Using

@@ -1,0 +1,277 @@
+Imports MySqlConnector
+
+''' <summary>
+''' Devices view: tiles, connection scan, sync from a Microscan database, an Axicon 1D and a REA
+''' CSV export, audit and calibration PDFs. Devices 600 (Microscan), 601 (Axicon 1D), 602 (REA) and
+''' 603 (Microscan, its database dropped by the scan test), each with a database of its own.
+''' </summary>
+<Collection("App")>
+Public Class DeviceTests
+    Implements IDisposable
+    Shared ReadOnly Db As String = AppFixture.DbName
+    Shared ready As Boolean
+    Shared ReadOnly Ids As Integer() = {600, 601, 602, 603}
+    Shared ReadOnly Period As Date() = {#3/1/2024#, #3/31/2024#}
+
+    Public Sub New(app As AppFixture)
+        If Not ready Then Setup()
+        ready = True
+        SyncTime = Now
+    End Sub
+
+    ''' <summary>Back to the start view, as the other tests find the program.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppFixture.Click(frmStartup.LblBtn7)
+    End Sub
+
+    Shared Function Exec(database As String, sql As String, Optional scalar As Boolean = False) As Object
+        Using c As New MySqlConnection("server=localhost;uid=dashboard;pwd=dashboard;SSLMode=None;database=" & database)
+            c.Open()
+            Dim cmd As New MySqlCommand(sql, c)
+            Return If(scalar, cmd.ExecuteScalar(), cmd.ExecuteNonQuery())
+        End Using
+    End Function
+
+    Shared Function Count(database As String, table As String, Optional where As String = "1") As Integer
+        Return CInt(Exec(database, "SELECT COUNT(*) FROM " & table & " WHERE " & where, True))
+    End Function
+
+    Shared Sub Setup()
+        ' xdg-open shows the PDFs with $BROWSER when no viewer is set up: here one that does nothing.
+        Environment.SetEnvironmentVariable("BROWSER", "true")
+        Dim dir As String = IO.Path.Combine(AppFixture.WorkDir, "dev6")
+        IO.Directory.CreateDirectory(dir)
+        Dim reports As String = "(ReportID int, SectorID int, LclTime datetime, GmtTime datetime, X1 int, Y1 int, SizeX int, SizeY int, Thumbnail blob, Reference varchar(99) NOT NULL, OverallGrade varchar(99), DecodedText varchar(99)"
+        Dim data As String = "CREATE TABLE ReportData (ReportID int, ParameterName varchar(99), ParameterValue varchar(99) NOT NULL, Category int, Sequence int);"
+        For Each d In {"ms", "ax", "rea", "off"}
+            Exec(Db, "DROP DATABASE IF EXISTS " & Db & "_" & d & "; CREATE DATABASE " & Db & "_" & d)
+        Next
+        Exec(Db & "_ms", "CREATE TABLE Reports " & reports & "); " & data &
+             "CREATE TABLE Settings (Category varchar(99), SettingName varchar(99), SettingValue varchar(99));
+              CREATE TABLE Calibration (SerialNumber varchar(99), LastCalDate datetime);
+              CREATE TABLE AuditTrail (LclTime datetime, GmtTime datetime, OperatorID varchar(99), Message text);
+              CREATE TABLE CalibrationHistory (LclTime datetime, GmtTime datetime, OperatorID varchar(99), OperatorName varchar(99), Decodability varchar(9), Contrast varchar(9), Modulation varchar(9), Rmax varchar(9), SerialNumber varchar(99), FieldOfView double);
+              INSERT INTO Settings VALUES ('Camera','DefaultSN','4711'), ('Associations','4711','LVS-SN-98765'), ('Database','Version','LVS-95xx Version 4.4');
+              INSERT INTO Calibration VALUES ('47116', '2024-02-01');
+              INSERT INTO Reports VALUES (1,0,'2024-03-14 09:00:00','2024-03-14 08:00:00',0,0,0,0,NULL,'MS-REF-1','3.5/10/660','MS-DATA-1'),
+                                         (2,0,'2024-03-14 09:05:00','2024-03-14 08:05:00',0,0,0,0,NULL,'MS-REF-2','2.0/10/660','MS-DATA-2');
+              INSERT INTO ReportData VALUES (1,'Overall grade','3.5/10/660',0,1), (1,'Reference','MS-REF-1',0,2), (1,'Symbology','EAN-13',2,3),
+                                            (2,'Overall grade','2.0/10/660',0,1), (2,'Reference','MS-REF-2',0,2), (2,'Symbology','EAN-13',2,3);
+              INSERT INTO AuditTrail VALUES ('2024-03-14 08:00:00','2024-03-14 07:00:00','op1','Audit in period one'),
+                                            ('2024-03-14 08:30:00','2024-03-14 07:30:00','op2','Audit in period two'),
+                                            ('2023-01-02 08:00:00','2023-01-02 07:00:00','op1','Audit before period');
+              INSERT INTO CalibrationHistory VALUES ('2024-03-13 07:00:00','2024-03-13 06:00:00','op1','Calib Operator','0.90','80','0.75','85','CAL-SN-777',12.5),
+                                                    ('2023-01-02 07:00:00','2023-01-02 06:00:00','op1','Old Operator','0.90','80','0.75','85','CAL-SN-OLD',12.5);")
+
+        ' Axicon 1D: the 57 CSV columns go to axicon, then to Reports and ReportData (dd.mm.yyyy dates).
+        Dim axcols As String = "Code Product Reference ScanFile Date Time UIVersion SerialNumber Aperture Wavelength LastCalISO Grade GradeANSI ApertureRefNum NumScans Symbology XDim Ratio Encodation NumElements_1 PCS Gain Tolerance MAgOrRatio StructureOKPass StructureOKFail CDOKPass CDOKFail LeftMarginOKPass LeftMarginOKFail RightMarginOKPass RightMarginOKFail GradeInfo RMin RMax SymbolContrast MinEdgeContrast Modulation Defects Decodability Decode RMinPercent RMaxPercent Threshold_1 SymbolContrastPercent MinEdgeContrastPercent ModulationPercent DefectsPercent DecodabilityPercent DecodePercent RMinANSI SymbolContrastANSI MinEdgeContrastANSI ModulationANSI DefectsANSI DecodabilityANSI DecodeANSI"
+        Exec(Db & "_ax", "CREATE TABLE axicon (" & String.Join(", ", axcols.Split(" "c).Select(Function(c) c & " varchar(99)")) & "); CREATE TABLE Reports " & reports & "); " & data)
+        Dim csv As New List(Of String) From {axcols.Replace(" ", ";")}
+        For Each r In {"AX-1;10:11:12", "AX-2;10:12:00"}
+            Dim v As String() = Enumerable.Repeat("10", 57).ToArray
+            v(0) = r.Split(";"c)(0) & "-DATA" : v(2) = r.Split(";"c)(0) & "-REF" : v(4) = "15.03.2024" : v(5) = r.Split(";"c)(1)
+            v(10) = "2024-01-10" : v(15) = "EAN-13" : v(32) = "3.5/06/660"
+            csv.Add(String.Join(";", v))
+        Next
+        IO.File.WriteAllLines(IO.Path.Combine(dir, "axicon.csv"), csv)
+
+        ' REA: quoted fields, 233 a line; a single report takes its uuid from field 31.
+        Exec(Db & "_rea", "CREATE TABLE Reports " & reports & ", MeasureError int, Uuid varchar(99)); " & data)
+        Using bmp As New Bitmap(8, 8)
+            bmp.Save(IO.Path.Combine(dir, "thumb.png"), Imaging.ImageFormat.Png)
+        End Using
+        csv = New List(Of String) From {String.Join(";", Enumerable.Range(0, 233).Select(Function(i) "H" & i))}
+        For Each r In {"1;11:00:00;thumb.png", "2;11:05:00;"}
+            Dim v As String() = Enumerable.Repeat("", 233).ToArray
+            Dim p As String() = r.Split(";"c)
+            v(0) = "REA VeriCube 2.1" : v(11) = "2024-03-15 " & p(1) : v(13) = "DataMatrix" : v(14) = "REA-DATA-" & p(0)
+            v(29) = "3.0" : v(30) = "B" : v(31) = "uuid-rea-" & p(0) : v(35) = "4" : v(174) = "REA-REF-" & p(0)
+            v(100) = If(p(2) = "", "", dir) : v(101) = p(2)
+            csv.Add(String.Join(";", v.Select(Function(x) """" & x & """")))
+        Next
+        IO.File.WriteAllLines(IO.Path.Combine(dir, "rea.csv"), csv)
+
+        ' Registered as FormSettingsDevices saves them: devices, devicedb, date format (setting 7).
+        Dim pass As String = encodeCipher("dashboard")
+        For Each d In {"600,'MS 600',1,'','','ms'", "601,'Axicon 601',6,'" & dir & "','axicon.csv','ax'", "602,'REA 602',9,'" & dir & "','rea.csv','rea'", "603,'Offline 603',4,'','','off'"}
+            Dim f As String() = d.Split(","c)
+            Exec(Db, "INSERT INTO devices (id, name, devicetyp, syncpath, syncfile) VALUES (" & String.Join(",", f.Take(5)) & ")")
+            Exec(Db, "INSERT INTO devicedb (id, devid, dbname, dbserver, dbport, dbuser, dbpass, dbms) VALUES (" & f(0) & "," & f(0) & ",'" & Db & "_" & f(5).Trim("'"c) & "','localhost',3306,'dashboard','" & pass & "',0)")
+        Next
+        Exec(Db, "INSERT INTO usersettings VALUES (0, 1, 7, 601, '0')")
+        AppFixture.Ui(Sub()
+                          ModSQL.LoadDevices()
+                          frmStartup.CreateDeviceLabels()
+                      End Sub)
+    End Sub
+
+    Shared Sub WaitFor(cond As Func(Of Boolean), what As String, Optional seconds As Integer = 30)
+        Dim until As Date = Now.AddSeconds(seconds)
+        While Not cond()
+            Assert.True(Now < until, "timeout: " & what)
+            Threading.Thread.Sleep(250)
+        End While
+    End Sub
+
+    Shared Function DbActive(id As Integer) As Integer
+        Dim v As Integer
+        AppFixture.Ui(Sub() v = CInt(ModSQL.GetDeviceRow(id)("dbactive")))
+        Return v
+    End Function
+
+    ''' <summary>Lets the next Timer1 tick scan the devices and waits until each has the state.</summary>
+    Shared Sub Scan(states As Integer())
+        AppFixture.Ui(Sub() ConnTime = Now.AddSeconds(-ConnTimeout - 1))
+        WaitFor(Function() Enumerable.Range(0, states.Length).All(Function(i) DbActive(Ids(i)) = states(i)), "scan")
+    End Sub
+
+    Shared Function Tile(id As Integer) As DevicePanel
+        Return frmStartup.MdiDevices.Controls.OfType(Of DevicePanel).FirstOrDefault(Function(p) p.id = id)
+    End Function
+
+    ''' <summary>Devices view, scanned, the tile of id selected and the pickers set to March 2024.</summary>
+    Shared Sub SelectDevice(id As Integer)
+        AppFixture.Click(frmStartup.LblBtn4)
+        If DbActive(id) <> 1 Then Scan({1, 1, 1})
+        AppFixture.Ui(Sub()
+                          frmStartup.dtpFrom.Value = Period(0)
+                          frmStartup.dtpTo.Value = Period(1)
+                      End Sub)
+        Dim t As DevicePanel = Nothing
+        AppFixture.Ui(Sub() t = Tile(id))
+        AppFixture.Click(t)
+    End Sub
+
+    ''' <summary>Clicks a menu entry and returns the text of the one PDF it wrote in the reports folder.</summary>
+    Shared Function MenuPdf(menu As Label, prefix As String) As String
+        Dim folder As String = IO.Path.GetFullPath(strReportPath)
+        Dim before As String() = IO.Directory.GetFiles(folder, prefix & "*.pdf")
+        AppFixture.Click(menu)
+        Dim made As String() = IO.Directory.GetFiles(folder, prefix & "*.pdf").Except(before).ToArray
+        Assert.Single(made)
+        Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim text As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DevicesViewShowsATilePerDeviceToSelectAndSwitch()
+        SelectDevice(601)
+        Dim names As New List(Of String)
+        Dim selected, active As Boolean
+        AppFixture.Ui(Sub()
+                          names = Ids.Select(Function(i) Tile(i).DeviceName.Text & "/" & Tile(i).Devicetyp.Text & "/" & Tile(i).Manufacturer.Text).ToList
+                          selected = Tile(601).Selected And Not Tile(600).Selected
+                      End Sub)
+        Assert.Equal({"MS 600/9505/Microscan", "Axicon 601/6000/Axicon", "REA 602/VeriCube/REA", "Offline 603/9580/Microscan"}, names)
+        Assert.True(selected)
+        Assert.Equal(601, frmStartup.MdiDevices.DeviceID)
+
+        ' The tile switches the device like its left label does, whichever was used before.
+        Dim label As Label = frmStartup.PanelLeftContentDevices.Controls.OfType(Of Label).First(Function(l) l.Text = "Axicon 601")
+        For Each [step] In {"label 1", "tile 0", "tile 1", "label 0"}
+            If [step].StartsWith("label") Then
+                AppFixture.Click(label)
+            Else
+                AppFixture.Ui(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tile(601), New Object() {EventArgs.Empty}))
+            End If
+            AppFixture.Ui(Sub() active = ModSQL.ReportDevices.Contains(601))
+            Assert.Equal([step].EndsWith("1"), active)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ScanReadsTheMicroscanAndColoursAStoppedDatabaseOffline()
+        AppFixture.Click(frmStartup.LblBtn4)
+        Exec(Db, "CREATE DATABASE IF NOT EXISTS " & Db & "_off")
+        Scan({1, 1, 1, 1})
+        Dim serial As String = "", software As String = "", colour As Color
+        AppFixture.Ui(Sub()
+                          serial = Tile(600).Serial.Text
+                          software = Tile(600).Software.Text
+                          colour = Tile(603).DevicePicture.BackColor
+                      End Sub)
+        Assert.Equal("LVS-SN-98765", serial)
+        Assert.Equal("LVS-95xx Version 4.4", software)
+        Assert.Equal("LVS-SN-98765", Exec(Db, "SELECT serial FROM devices WHERE id = 600", True))
+        Assert.Equal(myColor.db_green, colour)
+
+        ' Stopped: the database is gone and so are its open connections.
+        Exec(Db, "DROP DATABASE " & Db & "_off")
+        For Each c In Exec(Db, "SELECT GROUP_CONCAT(id) FROM information_schema.processlist WHERE db = '" & Db & "_off'", True).ToString.Split({","c}, StringSplitOptions.RemoveEmptyEntries)
+            Exec(Db, "KILL " & c)
+        Next
+        Scan({1, 1, 1, -1})
+        Dim label As Color
+        AppFixture.Ui(Sub()
+                          colour = Tile(603).DevicePicture.BackColor
+                          label = frmStartup.PanelLeftContentDevices.Controls.OfType(Of Label).First(Function(l) l.Text = "603").BackColor
+                      End Sub)
+        Assert.Equal(myColor.db_red, colour)
+        Assert.Equal(myColor.db_red, label)
+    End Sub
+
+    <Fact>
+    Public Sub SyncCopiesEveryReportWithItsDataOnce()
+        SelectDevice(600)
+        For Each t In {"Reports", "ReportData", "AuditTrail", "CalibrationHistory"}
+            Exec(Db, "DELETE FROM " & t & " WHERE DeviceID BETWEEN 600 AND 603")
+        Next
+        For Each copied In {2, 0}
+            Dim last As Integer = CInt(Exec(Db, "SELECT COALESCE(MAX(id), 0) FROM dashlog", True))
+            Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg LIKE 'Device: 60_ Reports: "
+            AppFixture.Click(frmStartup.lblMenu5)
+            WaitFor(Function() Count(Db, "dashlog", logged & "%'") = 3, "sync")
+            Assert.Equal(3, Count(Db, "dashlog", logged & copied & " %'"))
+            For Each d In {"600 ms", "601 ax", "602 rea"}
+                Dim id As String = d.Split(" "c)(0), dev As String = Db & "_" & d.Split(" "c)(1)
+                Assert.Equal(2, Count(dev, "Reports"))
+                Assert.Equal(2, Count(Db, "Reports", "DeviceID = " & id))
+                Assert.True(Count(dev, "ReportData") >= 6, d)
+                Assert.Equal(Count(dev, "ReportData"), Count(Db, "ReportData", "DeviceID = " & id))
+            Next
+            Assert.Equal(3, Count(Db, "AuditTrail", "DeviceID = 600"))
+            Assert.Equal(2, Count(Db, "CalibrationHistory", "DeviceID = 600"))
+        Next
+        Assert.Equal("MS-DATA-2", Exec(Db, "SELECT DecodedText FROM Reports WHERE DeviceID = 600 AND ReportID = 2", True))
+        Assert.Equal("uuid-rea-1", Exec(Db, "SELECT Uuid FROM Reports WHERE DeviceID = 602 AND ReportID = 1", True))
+        Assert.Equal(1, Count(Db, "Reports", "DeviceID = 602 AND LENGTH(Thumbnail) > 0"))
+        Assert.Equal(0, Count(Db, "devices", "id BETWEEN 600 AND 602 AND lastsync IS NULL"))
+    End Sub
+
+    <Fact>
+    Public Sub AuditPdfListsTheDevicesTrailOfThePeriod()
+        ModSync.SyncDevice(600)
+        SelectDevice(600)
+        Dim text As String = MenuPdf(frmStartup.lblMenu1, "Audit")
+        Assert.Contains("MS 600", text)
+        Assert.Contains("Audit in period one", text)
+        Assert.Contains("Audit in period two", text)
+        Assert.DoesNotContain("Audit before period", text)
+    End Sub
+
+    <Fact>
+    Public Sub CalibrationPdfListsTheDevicesHistoryOfThePeriod()
+        ModSync.SyncDevice(600)
+        SelectDevice(600)
+        Dim text As String = MenuPdf(frmStartup.lblMenu2, "Calibration")
+        Assert.Contains("Calibration Report", text)
+        Assert.Contains("MS 600", text)
+        Assert.Contains("Calib Operator", text)
+        Assert.Contains("CAL-SN-777", text)
+        Assert.DoesNotContain("CAL-SN-OLD", text)
+    End Sub
+
+    <Fact>
+    Public Sub OtherMakesGetNotAvailable()
+        SelectDevice(601)
+        AppFixture.Dialogs.Clear()
+        Dim folder As String = IO.Path.GetFullPath(strReportPath)
+        Dim before As Integer = IO.Directory.GetFiles(folder, "Calibration*.pdf").Length
+        AppFixture.Click(frmStartup.lblMenu2)
+        Assert.Contains(AppFixture.Dialogs, Function(t) t.Contains(Global.dashboard.My.Resources.Resources.NotAvailable))
+        Assert.Equal(before, IO.Directory.GetFiles(folder, "Calibration*.pdf").Length)
+    End Sub
+End Class
