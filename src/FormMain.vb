@@ -633,6 +633,8 @@ Partial Public Class FormMain
             child.MdiParent = Me
             child.FormBorderStyle = FormBorderStyle.None
         Next
+        ' The first connection scan, so tiles and label colours do not wait for ConnTimeout.
+        MdiDevices.ScanDevices()
 
         Application.AddMessageFilter(Me)
         IdleTime = Now

@@ -3,7 +3,7 @@ Imports MySqlConnector
 ''' <summary>
 ''' Devices view: tiles, connection scan, sync from a Microscan database, an Axicon 1D and a REA
 ''' CSV export, audit and calibration PDFs. Devices 600 (Microscan), 601 (Axicon 1D), 602 (REA) and
-''' 603 (Microscan, its database dropped by the scan test), each with a database of its own.
+''' 603 (Microscan without data, its database stopped by the scan test), each with a database of its own.
 ''' </summary>
 <Collection("App")>
 Public Class DeviceTests
@@ -46,12 +46,14 @@ Public Class DeviceTests
         For Each d In {"ms", "ax", "rea", "off"}
             Exec(Db, "DROP DATABASE IF EXISTS " & Db & "_" & d & "; CREATE DATABASE " & Db & "_" & d)
         Next
-        Exec(Db & "_ms", "CREATE TABLE Reports " & reports & "); " & data &
+        Dim microscan As String = "CREATE TABLE Reports " & reports & "); " & data &
              "CREATE TABLE Settings (Category varchar(99), SettingName varchar(99), SettingValue varchar(99));
               CREATE TABLE Calibration (SerialNumber varchar(99), LastCalDate datetime);
               CREATE TABLE AuditTrail (LclTime datetime, GmtTime datetime, OperatorID varchar(99), Message text);
-              CREATE TABLE CalibrationHistory (LclTime datetime, GmtTime datetime, OperatorID varchar(99), OperatorName varchar(99), Decodability varchar(9), Contrast varchar(9), Modulation varchar(9), Rmax varchar(9), SerialNumber varchar(99), FieldOfView double);
-              INSERT INTO Settings VALUES ('Camera','DefaultSN','4711'), ('Associations','4711','LVS-SN-98765'), ('Database','Version','LVS-95xx Version 4.4');
+              CREATE TABLE CalibrationHistory (LclTime datetime, GmtTime datetime, OperatorID varchar(99), OperatorName varchar(99), Decodability varchar(9), Contrast varchar(9), Modulation varchar(9), Rmax varchar(9), SerialNumber varchar(99), FieldOfView double);"
+        Exec(Db & "_off", microscan)
+        Exec(Db & "_ms", microscan &
+             "INSERT INTO Settings VALUES ('Camera','DefaultSN','4711'), ('Associations','4711','LVS-SN-98765'), ('Database','Version','LVS-95xx Version 4.4');
               INSERT INTO Calibration VALUES ('47116', '2024-02-01');
               INSERT INTO Reports VALUES (1,0,'2024-03-14 09:00:00','2024-03-14 08:00:00',0,0,0,0,NULL,'MS-REF-1','3.5/10/660','MS-DATA-1'),
                                          (2,0,'2024-03-14 09:05:00','2024-03-14 08:05:00',0,0,0,0,NULL,'MS-REF-2','2.0/10/660','MS-DATA-2');
@@ -185,7 +187,6 @@ Public Class DeviceTests
     <Fact>
     Public Sub ScanReadsTheMicroscanAndColoursAStoppedDatabaseOffline()
         AppFixture.Click(frmStartup.LblBtn4)
-        Exec(Db, "CREATE DATABASE IF NOT EXISTS " & Db & "_off")
         Scan({1, 1, 1, 1})
         Dim serial As String = "", software As String = "", colour As Color
         AppFixture.Ui(Sub()
@@ -221,10 +222,11 @@ Public Class DeviceTests
         Next
         For Each copied In {2, 0}
             Dim last As Integer = CInt(Exec(Db, "SELECT COALESCE(MAX(id), 0) FROM dashlog", True))
-            Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg LIKE 'Device: 60_ Reports: "
+            Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg REGEXP '^Device: 60[0-2] Reports: "
             AppFixture.Click(frmStartup.lblMenu5)
-            WaitFor(Function() Count(Db, "dashlog", logged & "%'") = 3, "sync")
-            Assert.Equal(3, Count(Db, "dashlog", logged & copied & " %'"))
+            WaitFor(Function() Not CType(GetType(ModSync).GetProperty("BGWSyncDevices", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), ComponentModel.BackgroundWorker).IsBusy, "sync")
+            Assert.Equal(3, Count(Db, "dashlog", logged & "'"))
+            Assert.Equal(3, Count(Db, "dashlog", logged & copied & " '"))
             For Each d In {"600 ms", "601 ax", "602 rea"}
                 Dim id As String = d.Split(" "c)(0), dev As String = Db & "_" & d.Split(" "c)(1)
                 Assert.Equal(2, Count(dev, "Reports"))
