@@ -27,7 +27,7 @@ Public Module myColor
     Public LabelNoSelectBackColor As Color = db_darkgray
     Public PanelBackColor As Color = db_back
     Public PanelForeColor As Color = Color.White
-    Public PanelDialogBackColor As Color = gray240
+    Public PanelDialogBackColor As Color = Color.FromArgb(80, 80, 80)
     Public Header1BackColor As Color = db_lightblue
     Public MainBackColor As Color = db_back
 
