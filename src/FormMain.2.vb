@@ -96,7 +96,7 @@ Partial Public Class FormMain
                         ChartChanged = True
                     Case "5"
                         trendNR = Not trendNR
-                        SetLabelCheckBox(lblMenu2, trendNR)
+                        SetLabelCheckBox(lblMenu5, trendNR)
                         LblBtn_Click(LblBtn1, System.EventArgs.Empty)
                         ChartChanged = True
                     Case "6"

@@ -10,6 +10,7 @@ Partial Public Class FormMain
     Public MdiAnalysis As FormAnalysis
     Public MdiGS1 As FormGS1
     Public MdiCodeWidth As FormCodeWidth
+    Public MdiChart As FormChart
     Public WaitDialog As FormWaitDialog
     Private mdiClientControl As MdiClient
     Private vReference, vReportId, LclTime, OverallGrade, ChartChanged As Boolean
@@ -572,7 +573,7 @@ Partial Public Class FormMain
             PanelLeft.Visible = False
             lblFSDate.Visible = True
             lblFSTime.Visible = True
-            btnFullscreen.Visible = False
+            btnFullscreen.Visible = True
         Else
             PanelHeader2.Visible = True
             PanelLeft.Visible = True
@@ -629,7 +630,8 @@ Partial Public Class FormMain
         MdiAnalysis = New FormAnalysis
         MdiGS1 = New FormGS1
         MdiCodeWidth = New FormCodeWidth
-        For Each child As Form In New Form() {MdiDevices, MdiReports, MdiProcess, MdiSettings, MdiAnalysis, MdiGS1, MdiCodeWidth}
+        MdiChart = New FormChart
+        For Each child As Form In New Form() {MdiDevices, MdiReports, MdiProcess, MdiSettings, MdiAnalysis, MdiGS1, MdiCodeWidth, MdiChart}
             child.MdiParent = Me
             child.FormBorderStyle = FormBorderStyle.None
         Next
@@ -719,6 +721,9 @@ Partial Public Class FormMain
             child.Hide()
         Next
         Select Case ViewState
+            Case MainFormView.Chart
+                MdiChart.Show()
+                MdiChart.Redraw()
             Case MainFormView.Reports
                 MdiReports.Show()
             Case MainFormView.Analyses
