@@ -374,6 +374,8 @@ Partial Public Class FormMain
                     ' Process results are recalculated on every successful load. Only filtered
                     ' loads move the date and device controls.
                     MdiProcess.Recalc()
+                    ' Print writes the shown Process views, so it is open once a search has run.
+                    btnPrint.Enabled = True
                     If ProcessFilter.Filtered = True Then
                         dtpFrom.Value = ProcessFilter.DateFrom
                         dtpTo.Value = ProcessFilter.DateTo

@@ -765,7 +765,21 @@ Partial Public Class FormMain
         MdiGS1.MenuActSelect()
     End Sub
 
+    ''' <summary>
+    ''' Redraws the validate part of the Process view while it is shown: the validator box is
+    ''' filled, the panel cleared and the chosen validator's scans read anew (a new reference or
+    ''' grade threshold changes the trend), and TimerValidate keeps it current. Otherwise the timer
+    ''' stops.
+    ''' </summary>
     Public Sub ProcessValidateRedraw()
+        If MdiProcess.ViewValidate Then
+            MdiProcess.cbfill()
+            MdiProcess.PanelValidateClear()
+            MdiProcess.ChartValidateUpdate()
+            MdiProcess.TimerValidate.Start()
+        Else
+            MdiProcess.TimerValidate.Stop()
+        End If
     End Sub
 
     ''' <summary>Saves the program's settings at logout.</summary>

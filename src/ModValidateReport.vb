@@ -137,7 +137,7 @@ Module ModValidateReport
         tf.DrawString(FormData.lblHeaderRef.Text, ModPdf.fontHeader2, XBrushes.Black, New XRect(BorderLeft, 3.9 * 28.3333, 4 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
         mygfx.DrawString(FormData.lblHeaderRefVal.Text, ModPdf.fontHeader2bold, XBrushes.Black, New XRect(BorderLeft + 4.5 * 28.3333, 3.9 * 28.3333, 8 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
 
-        tf.DrawString(FormData.lblValidateMeasure1Val.Text, ModPdf.fontHeader2, XBrushes.Black, New XRect(BorderLeft, 4.6 * 28.3333, 4 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
+        tf.DrawString(FormData.lblValidateMeasure1.Text, ModPdf.fontHeader2, XBrushes.Black, New XRect(BorderLeft, 4.6 * 28.3333, 4 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
         mygfx.DrawString(FormData.lblValidateMeasure1Val.Text, ModPdf.fontHeader2bold, XBrushes.Black, New XRect(BorderLeft + 4.5 * 28.3333, 4.6 * 28.3333, 5 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
 
         tf.DrawString(FormData.lblValidateMeasure2.Text, ModPdf.fontHeader2, XBrushes.Black, New XRect(BorderLeft, 5.3 * 28.3333, 4 * 28.3333, 0.7 * 28.3333), XStringFormats.TopLeft)
