@@ -10,6 +10,7 @@ Partial Public Class FormMain
     Public MdiAnalysis As FormAnalysis
     Public MdiGS1 As FormGS1
     Public MdiCodeWidth As FormCodeWidth
+    Public MdiChart As FormChart
     Public WaitDialog As FormWaitDialog
     Private mdiClientControl As MdiClient
     Private vReference, vReportId, LclTime, OverallGrade, ChartChanged As Boolean
@@ -572,7 +573,7 @@ Partial Public Class FormMain
             PanelLeft.Visible = False
             lblFSDate.Visible = True
             lblFSTime.Visible = True
-            btnFullscreen.Visible = False
+            btnFullscreen.Visible = True
         Else
             PanelHeader2.Visible = True
             PanelLeft.Visible = True
@@ -629,7 +630,8 @@ Partial Public Class FormMain
         MdiAnalysis = New FormAnalysis
         MdiGS1 = New FormGS1
         MdiCodeWidth = New FormCodeWidth
-        For Each child As Form In New Form() {MdiDevices, MdiReports, MdiProcess, MdiSettings, MdiAnalysis, MdiGS1, MdiCodeWidth}
+        MdiChart = New FormChart
+        For Each child As Form In New Form() {MdiDevices, MdiReports, MdiProcess, MdiSettings, MdiAnalysis, MdiGS1, MdiCodeWidth, MdiChart}
             child.MdiParent = Me
             child.FormBorderStyle = FormBorderStyle.None
         Next
@@ -721,6 +723,9 @@ Partial Public Class FormMain
             child.Hide()
         Next
         Select Case ViewState
+            Case MainFormView.Chart
+                MdiChart.Show()
+                MdiChart.Redraw()
             Case MainFormView.Reports
                 MdiReports.Show()
             Case MainFormView.Analyses
@@ -767,7 +772,21 @@ Partial Public Class FormMain
         MdiGS1.MenuActSelect()
     End Sub
 
+    ''' <summary>
+    ''' Redraws the validate part of the Process view while it is shown: the validator box is
+    ''' filled, the panel cleared and the chosen validator's scans read anew (a new reference or
+    ''' grade threshold changes the trend), and TimerValidate keeps it current. Otherwise the timer
+    ''' stops.
+    ''' </summary>
     Public Sub ProcessValidateRedraw()
+        If MdiProcess.ViewValidate Then
+            MdiProcess.cbfill()
+            MdiProcess.PanelValidateClear()
+            MdiProcess.ChartValidateUpdate()
+            MdiProcess.TimerValidate.Start()
+        Else
+            MdiProcess.TimerValidate.Stop()
+        End If
     End Sub
 
     ''' <summary>Saves the program's settings at logout.</summary>
