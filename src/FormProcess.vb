@@ -598,7 +598,7 @@ Public Class FormProcess
             Me.Cursor = Cursors.Default
             doc = Path.Combine(strReportPath, vpath)
             ' Opens the saved file with the program Windows associates with PDF files.
-            System.Diagnostics.Process.Start(doc)
+            OpenDocument(doc)
         End If
 
     End Sub

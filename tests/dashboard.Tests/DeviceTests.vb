@@ -37,8 +37,6 @@ Public Class DeviceTests
     End Function
 
     Shared Sub Setup()
-        ' xdg-open shows the PDFs with $BROWSER when no viewer is set up: here one that does nothing.
-        Environment.SetEnvironmentVariable("BROWSER", "true")
         Dim dir As String = IO.Path.Combine(AppFixture.WorkDir, "dev6")
         IO.Directory.CreateDirectory(dir)
         Dim reports As String = "(ReportID int, SectorID int, LclTime datetime, GmtTime datetime, X1 int, Y1 int, SizeX int, SizeY int, Thumbnail blob, Reference varchar(99) NOT NULL, OverallGrade varchar(99), DecodedText varchar(99)"

@@ -155,12 +155,7 @@ Public Class ProcessTests
         WaitFor(Function() p.lblValidateCount.Text = "4" AndAlso Not p.BgwValidate.IsBusy)
         Assert.True(f.btnPrint.Enabled, "print")
         Dim before As String() = IO.Directory.GetFiles(strReportPath, "Process*.pdf")
-        Try
-            AppFixture.Click(f.btnPrint)
-        Catch ex As Exception When TypeOf ex.GetBaseException Is System.ComponentModel.Win32Exception
-            ' Mono 6.8 does not hand a document to xdg-open (mono/mono#19836): the viewer step
-            ' after Save throws here.
-        End Try
+        AppFixture.Click(f.btnPrint)
         Dim pdf As String = IO.Directory.GetFiles(strReportPath, "Process*.pdf").Except(before).Single
         Dim pdftext As String = ReadPdfText(pdf)
         Assert.Contains("T5P-ALPHA", pdftext)
