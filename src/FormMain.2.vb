@@ -15,7 +15,8 @@ Partial Public Class FormMain
             Case MainFormView.Analyses
                 Select Case submenu
                     Case "1"
-                        ' Only this analysis option redraws the view immediately.
+                        ' The choice is shown or hidden at once; menu 2 acts at the next search,
+                        ' menus 3 to 6 show or hide their column at once.
                         AnalysisConfig = Not AnalysisConfig
                         SetLabelCheckBox(lblMenu1, AnalysisConfig)
                         MdiAnalysis.Redraw()
@@ -25,15 +26,19 @@ Partial Public Class FormMain
                     Case "3"
                         vReference = Not vReference
                         SetLabelCheckBox(lblMenu3, vReference)
+                        MdiAnalysis.ListReports()
                     Case "4"
                         vReportId = Not vReportId
                         SetLabelCheckBox(lblMenu4, vReportId)
+                        MdiAnalysis.ListReports()
                     Case "5"
                         LclTime = Not LclTime
                         SetLabelCheckBox(lblMenu5, LclTime)
+                        MdiAnalysis.ListReports()
                     Case "6"
                         OverallGrade = Not OverallGrade
                         SetLabelCheckBox(lblMenu6, OverallGrade)
+                        MdiAnalysis.ListReports()
                 End Select
             Case MainFormView.Devices
                 Select Case submenu

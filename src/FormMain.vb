@@ -12,7 +12,8 @@ Partial Public Class FormMain
     Public MdiCodeWidth As FormCodeWidth
     Public WaitDialog As FormWaitDialog
     Private mdiClientControl As MdiClient
-    Private vReference, vReportId, LclTime, OverallGrade, ChartChanged As Boolean
+    Public vReference, vReportId, LclTime, OverallGrade As Boolean
+    Private ChartChanged As Boolean
     Private DateFrom As DateTime
     Private DateTo As DateTime
 

@@ -62,13 +62,13 @@ Module ModPdf
         Implements IFontResolver
 
         Public Function ResolveTypeface(familyName As String, bold As Boolean, italic As Boolean) As FontResolverInfo Implements IFontResolver.ResolveTypeface
-            Return New FontResolverInfo(If(bold, "B", "") & If(italic, "I", ""))
+            Return New FontResolverInfo(If(bold Or italic, If(bold, "B", "") & If(italic, "I", ""), "R"))
         End Function
 
         Public Function GetFont(faceName As String) As Byte() Implements IFontResolver.GetFont
             Dim files As String() = {"DejaVuSans.ttf", "DejaVuSans-Bold.ttf", "DejaVuSans-Oblique.ttf", "DejaVuSans-BoldOblique.ttf"}
             Dim winfiles As String() = {"arial.ttf", "arialbd.ttf", "ariali.ttf", "arialbi.ttf"}
-            Dim i As Integer = Array.IndexOf({"", "B", "I", "BI"}, faceName)
+            Dim i As Integer = Array.IndexOf({"R", "B", "I", "BI"}, faceName)
             Dim linux As String = System.IO.Path.Combine("/usr/share/fonts/truetype/dejavu", files(i))
             If System.IO.File.Exists(linux) Then Return System.IO.File.ReadAllBytes(linux)
             Return System.IO.File.ReadAllBytes(System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Fonts), winfiles(i)))

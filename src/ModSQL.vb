@@ -1920,7 +1920,7 @@ Module ModSQL
                     If (Show1D And ReportParams(i).Show1D) Or
                    (Show2D And ReportParams(i).Show2D > 0) Then
                         row = GetReportRow(ReportParams(i).Name, 0)
-                        If row > 0 Then
+                        If row >= 0 Then
                             Drow(ReportParams(i).ShortName) = dtReportdata.Rows(row).Item("ParameterValue")
                         Else
                             Drow(ReportParams(i).ShortName) = ""
@@ -2302,7 +2302,7 @@ Module ModSQL
             MessageBox.Show(ex.Message)
         End Try
         Try
-            If System.IO.Path.GetFileName(fpath).Length > 0 Then System.Diagnostics.Process.Start(fpath)
+            If System.IO.Path.GetFileName(fpath).Length > 0 Then OpenDocument(fpath)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -31,4 +31,17 @@ Module ModWin32
         Catch ex As Globalization.CultureNotFoundException
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Opens a document with the program the system associates with it. Mono 6.8 does not hand a
+    ''' file that is not executable on to xdg-open (Process.Start throws Win32Exception), so under Unix
+    ''' xdg-open is then started directly.
+    ''' </summary>
+    Public Sub OpenDocument(file As String)
+        Try
+            Process.Start(file)
+        Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+            Process.Start(New ProcessStartInfo("xdg-open", """" & System.IO.Path.GetFullPath(file) & """") With {.UseShellExecute = False})
+        End Try
+    End Sub
 End Module
