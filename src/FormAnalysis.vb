@@ -95,7 +95,7 @@ Public Class FormAnalysis
         Dim cols As New List(Of AnalysisColumn)
         If frmStartup.vReference Then cols.Add(New AnalysisColumn With {.Name = "Referenz", .Caption = My.Resources.TooltipResource.AnalyseMenu3, .Width = 30})
         If frmStartup.vReportId Then cols.Add(New AnalysisColumn With {.Name = "ID", .Caption = My.Resources.TooltipResource.AnalyseMenu4, .Width = 15})
-        If frmStartup.LclTime Then cols.Add(New AnalysisColumn With {.Name = "LclTime", .Caption = My.Resources.TooltipResource.AnalyseMenu5, .Width = 30})
+        If frmStartup.LclTime Then cols.Add(New AnalysisColumn With {.Name = "LclTime", .Caption = My.Resources.TooltipResource.AnalyseMenu5, .Width = 35})
         If frmStartup.OverallGrade Then cols.Add(New AnalysisColumn With {.Name = "OverallGrade", .Caption = My.Resources.TooltipResource.AnalyseMenu6, .Width = 25, .Graded = True})
         For i As Integer = 0 To ReportParamCount - 1
             If ReportParams(i).selected AndAlso dtReports.Columns.Contains(ReportParams(i).ShortName) Then
@@ -157,13 +157,21 @@ Public Class FormAnalysis
                 lvLegend.Items.Add(New ListViewItem({ReportParams(i).ShortName, ReportParams(i).LongName}))
             End If
         Next
-        For Each g As AnsiGrade In {AnsiGrade.A, AnsiGrade.B, AnsiGrade.C, AnsiGrade.D, AnsiGrade.F, AnsiGrade.NR}
-            Dim item As New ListViewItem({If(g = AnsiGrade.NR, "NR", GradeString(g)), If(g = AnsiGrade.NR, "", GradeMin(g).ToString("0.0", gci) & " - " & GradeMax(g).ToString("0.0", gci))})
+        For Each g As AnsiGrade In LegendGrades
+            Dim item As New ListViewItem(GradeLegend(g))
             item.BackColor = CenAnsi.GradeColor(g)
             item.ForeColor = Color.White
             lvLegend.Items.Add(item)
         Next
     End Sub
+
+    Private ReadOnly LegendGrades As AnsiGrade() = {AnsiGrade.A, AnsiGrade.B, AnsiGrade.C, AnsiGrade.D, AnsiGrade.F, AnsiGrade.NR}
+
+    ''' <summary>A grade's letter and its range of values, as the legends show it.</summary>
+    Private Function GradeLegend(g As AnsiGrade) As String()
+        If g = AnsiGrade.NR Then Return {"NR", ""}
+        Return {GradeString(g), GradeMin(g).ToString("0.0", gci) & " - " & GradeMax(g).ToString("0.0", gci)}
+    End Function
 
     ''' <summary>
     ''' Writes the analysis PDF of dtReports into the reports folder: an overview per parameter,
@@ -223,6 +231,7 @@ Public Class FormAnalysis
                 cells(9) = numbers.Average.ToString("0.##", gci)
                 cells(10) = numbers.Max.ToString("0.##", gci)
             End If
+            If YPos + LineHeight + 3 > FooterTop Then PdfNewPage()
             PdfRow(cells, widths, colours, False)
         Next
 
@@ -243,14 +252,14 @@ Public Class FormAnalysis
         Next
 
         ' Legend: the colour scale, the grades with their colours and the parameters' long names.
-        If YPos + 12 * LineHeight + 60 > FooterTop Then PdfNewPage() Else YPos += LineHeight
-        PdfTitle(My.Resources.Legend)
         Dim img As XImage = ToXImage(My.Resources.Skala_Farbe)
-        gfx.DrawImage(img, BorderLeft, YPos, 150, 150 * img.PixelHeight / img.PixelWidth)
-        YPos += 150 * img.PixelHeight / img.PixelWidth + 4
-        For Each g As AnsiGrade In {AnsiGrade.A, AnsiGrade.B, AnsiGrade.C, AnsiGrade.D, AnsiGrade.F, AnsiGrade.NR}
-            PdfRow({If(g = AnsiGrade.NR, "NR", GradeString(g)), If(g = AnsiGrade.NR, "", GradeMin(g).ToString("0.0", gci) & " - " & GradeMax(g).ToString("0.0", gci))},
-                   {35, 100}, {XColor.FromArgb(CenAnsi.GradeColor(g).ToArgb), Nothing}, False)
+        Dim imgheight As Double = 150 * img.PixelHeight / img.PixelWidth
+        If YPos + LineHeight + 18 + imgheight + 4 + 6 * (LineHeight + 3) > FooterTop Then PdfNewPage() Else YPos += LineHeight
+        PdfTitle(My.Resources.Legend)
+        gfx.DrawImage(img, BorderLeft, YPos, 150, imgheight)
+        YPos += imgheight + 4
+        For Each g As AnsiGrade In LegendGrades
+            PdfRow(GradeLegend(g), {35, 100}, {XColor.FromArgb(CenAnsi.GradeColor(g).ToArgb), Nothing}, False)
         Next
         YPos += 4
         For Each p As AnalysisColumn In params

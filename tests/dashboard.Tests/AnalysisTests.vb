@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The Analyses view: choice of parameters and grades, search, the listed columns and column
 ''' menus, the analysis PDF, the CSV export per encoding and Process menu 6. Own devices 400 and
-''' 401 with reports in May 2001.
+''' 401 with reports in May 2011.
 ''' </summary>
 <Collection("App")>
 Public Class AnalysisTests
@@ -15,9 +15,9 @@ Public Class AnalysisTests
         SQLExec("DELETE FROM ReportData WHERE DeviceID IN (400, 401)")
         SQLExec("INSERT INTO devices (id, name, devicetyp) VALUES (400, 'T4 A', 1), (401, 'T4 B', 2)")
         SQLExec("INSERT INTO Reports (DeviceID, ReportID, LclTime, Reference, OverallGrade, DecodedText) VALUES " &
-                "(400, 1, '2001-05-03 10:00:00', 'T4-Prüf', '3.8/10/660', '4006381333931'), " &
-                "(400, 2, '2001-05-04 11:00:00', 'T4-Prüf', '2.7/10/660', '4006381333931'), " &
-                "(401, 1, '2001-05-05 12:00:00', 'T4-Other', '1.2/10/660', '4006381333948')")
+                "(400, 1, '2011-05-03 10:00:00', 'T4-Prüf', '3.8/10/660', '4006381333931'), " &
+                "(400, 2, '2011-05-04 11:00:00', 'T4-Prüf', '2.7/10/660', '4006381333931'), " &
+                "(401, 1, '2011-05-05 12:00:00', 'T4-Other', '1.2/10/660', '4006381333948')")
         ' Contrast is the first row of each report (Category, Sequence).
         SQLExec("INSERT INTO ReportData (DeviceID, ReportID, ParameterName, ParameterValue, Category, Sequence) VALUES " &
                 "(400,1,'Contrast','3.9/82%',0,1), (400,1,'Symbology','EAN-13',0,2), (400,1,'Rmax','85%',0,3), " &
@@ -61,11 +61,11 @@ Public Class AnalysisTests
                       End Sub)
     End Sub
 
-    ''' <summary>Searches May 2001 through the main window's button and waits for the result.</summary>
+    ''' <summary>Searches May 2011 through the main window's button and waits for the result.</summary>
     Private Sub Search()
         AppFixture.Ui(Sub()
-                          f.dtpFrom.Value = #5/1/2001#
-                          f.dtpTo.Value = #5/31/2001#
+                          f.dtpFrom.Value = #5/1/2011#
+                          f.dtpTo.Value = #5/31/2011#
                       End Sub)
         AppFixture.Click(f.btnSearch)
         WaitSearch()
