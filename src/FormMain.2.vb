@@ -101,7 +101,7 @@ Partial Public Class FormMain
                         ChartChanged = True
                     Case "5"
                         trendNR = Not trendNR
-                        SetLabelCheckBox(lblMenu2, trendNR)
+                        SetLabelCheckBox(lblMenu5, trendNR)
                         LblBtn_Click(LblBtn1, System.EventArgs.Empty)
                         ChartChanged = True
                     Case "6"
@@ -379,6 +379,8 @@ Partial Public Class FormMain
                     ' Process results are recalculated on every successful load. Only filtered
                     ' loads move the date and device controls.
                     MdiProcess.Recalc()
+                    ' Print writes the shown Process views, so it is open once a search has run.
+                    btnPrint.Enabled = True
                     If ProcessFilter.Filtered = True Then
                         dtpFrom.Value = ProcessFilter.DateFrom
                         dtpTo.Value = ProcessFilter.DateTo
