@@ -13,7 +13,8 @@ Partial Public Class FormMain
     Public MdiChart As FormChart
     Public WaitDialog As FormWaitDialog
     Private mdiClientControl As MdiClient
-    Private vReference, vReportId, LclTime, OverallGrade, ChartChanged As Boolean
+    Public vReference, vReportId, LclTime, OverallGrade As Boolean
+    Private ChartChanged As Boolean
     Private DateFrom As DateTime
     Private DateTo As DateTime
 
