@@ -310,6 +310,9 @@ Public Class FormCodeWidth
         'dgv
         For Each dgvRow As DataGridViewRow In dgvCode.Rows
             dgvRow.Height = myHeight
+            ' Rows that init has rebuilt would keep the 12 pt row template font, which does not fit
+            ' into these rows (Mono then draws no text).
+            dgvRow.DefaultCellStyle.Font = fontlabel
         Next
         ' All rows share myHeight, so the grid shows every row without scrolling.
         dgvCode.Height = dgvCode.Rows(0).Height * dgvCode.Rows.Count + 2

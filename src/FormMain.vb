@@ -760,6 +760,10 @@ Partial Public Class FormMain
     Sub ShowGS1()
         MdiGS1.Show()
         MdiChildResize()
+        ' The entry of the other mode (GS1 or product) is not this one's: CreateMenu sets the
+        ' remembered entry of this mode, else MenuActSelect takes the first.
+        MenuAct = Nothing
+        MdiGS1.RichTextBox1.Clear()
         MdiGS1.CreateMenu()
         MdiGS1.redraw()
         MdiGS1.MenuActSelect()

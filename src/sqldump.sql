@@ -440,3 +440,25 @@ INSERT IGNORE INTO ReportParam_en
   (79, 'Uuid', 'Unique id', 'Uuid', 'Unique id', 'Unique id for measurement', 0, 1, 1, 0, 0, 20),
   (80, 'Angle', 'Angle', 'Angle', 'Angle', 'Position of the code in degrees', 0, 0, 1, 0, 0, 18),
   (81, 'Structure', 'Structure', 'Struct', 'Structure', 'Structure of 2D Codes', 1, 0, 1, 2, 0, 18);
+
+-- GS1 reference of the Toolbox: group 1, category 1, subcategory 1 (ToolBoxView.GS1).
+-- Item 1 are the menu tiles (xpssub1 to 3 their three lines), item 2 the buttons
+-- under GS1 in the left panel (xpsitemname their text). xpstext is RTF; the
+-- backslashes are doubled for the SQL string.
+INSERT IGNORE INTO xps (xpsgroup, xpscategory, xpssubcategory, xpsitem, xpssubitem, xpsitemname, xpssub1, xpssub2, xpssub3, xpsdata, xpstext) VALUES
+  (1, 1, 1, 1, 1, '00', 'AI (00)', 'SSCC', 'n2+n18', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (00) SSCC\\b0\\par\\fs22 Nummer der Versandeinheit (Serial Shipping Container Code): 18 Ziffern, die letzte ist eine Pr\\''fcfziffer.\\par}'),
+  (1, 1, 1, 1, 2, '01', 'AI (01)', 'GTIN', 'n2+n14', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (01) GTIN\\b0\\par\\fs22 Globale Artikelnummer (Global Trade Item Number): 14 Ziffern, die letzte ist eine Pr\\''fcfziffer.\\par}'),
+  (1, 1, 1, 1, 3, '10', 'AI (10)', 'Charge', 'n2+x..20', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (10) Charge\\b0\\par\\fs22 Chargen- oder Losnummer: bis zu 20 Zeichen, variabel lang; folgt ein weiteres Element, endet es mit FNC1.\\par}'),
+  (1, 1, 1, 1, 4, '17', 'AI (17)', 'Verfalldatum', 'n2+n6', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (17) Verfalldatum\\b0\\par\\fs22 Verfalldatum als JJMMTT; TT = 00 steht f\\''fcr das Monatsende.\\par}'),
+  (1, 1, 1, 1, 5, '21', 'AI (21)', 'Seriennummer', 'n2+x..20', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (21) Seriennummer\\b0\\par\\fs22 Seriennummer: bis zu 20 Zeichen, variabel lang.\\par}'),
+  (1, 1, 1, 2, 1, 'GS1-128', '', '', '', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b GS1-128\\b0\\par\\fs22 Code 128 mit FNC1 direkt nach dem Startzeichen; die Daten sind Datenbezeichner (AI) und ihre Werte.\\par}'),
+  (1, 1, 1, 2, 2, 'GS1 DataMatrix', '', '', '', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b GS1 DataMatrix\\b0\\par\\fs22 Data Matrix mit FNC1 als erstem Zeichen; die Daten sind Datenbezeichner (AI) und ihre Werte.\\par}');
+
+INSERT IGNORE INTO xps_en (xpsgroup, xpscategory, xpssubcategory, xpsitem, xpssubitem, xpsitemname, xpssub1, xpssub2, xpssub3, xpsdata, xpstext) VALUES
+  (1, 1, 1, 1, 1, '00', 'AI (00)', 'SSCC', 'n2+n18', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (00) SSCC\\b0\\par\\fs22 Serial Shipping Container Code: 18 digits, the last one a check digit.\\par}'),
+  (1, 1, 1, 1, 2, '01', 'AI (01)', 'GTIN', 'n2+n14', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (01) GTIN\\b0\\par\\fs22 Global Trade Item Number: 14 digits, the last one a check digit.\\par}'),
+  (1, 1, 1, 1, 3, '10', 'AI (10)', 'Batch/Lot', 'n2+x..20', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (10) Batch/Lot\\b0\\par\\fs22 Batch or lot number: up to 20 characters, variable length; ends with FNC1 when another element follows.\\par}'),
+  (1, 1, 1, 1, 4, '17', 'AI (17)', 'Expiry date', 'n2+n6', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (17) Expiry date\\b0\\par\\fs22 Expiration date as YYMMDD; DD = 00 stands for the end of the month.\\par}'),
+  (1, 1, 1, 1, 5, '21', 'AI (21)', 'Serial number', 'n2+x..20', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b AI (21) Serial number\\b0\\par\\fs22 Serial number: up to 20 characters, variable length.\\par}'),
+  (1, 1, 1, 2, 1, 'GS1-128', '', '', '', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b GS1-128\\b0\\par\\fs22 Code 128 with FNC1 right after the start character; the data are application identifiers (AI) and their values.\\par}'),
+  (1, 1, 1, 2, 2, 'GS1 DataMatrix', '', '', '', '', '{\\rtf1\\ansi\\deff0{\\fonttbl{\\f0 Arial;}}\\f0\\fs28\\b GS1 DataMatrix\\b0\\par\\fs22 Data Matrix with FNC1 as its first character; the data are application identifiers (AI) and their values.\\par}');

@@ -1,0 +1,131 @@
+''' <summary>The Toolbox view: code-width calculator with barcode preview, GS1 reference, product texts.</summary>
+<Collection("App")>
+Public Class ToolboxTests
+    Public Sub New(app As AppFixture)
+    End Sub
+
+    ''' <summary>
+    ''' A symbology with a value at 600 dpi and X 0.339 mm (8 dots a module, 20 dots a wide element
+    ''' at ratio 2.5): the code length, and the preview's bars read back as modules, which must be the
+    ''' symbology's table entries of the value (n/w narrow/wide, or widths in modules), bar first.
+    ''' </summary>
+    <Theory>
+    <InlineData("ITF", "1234", "20.51 mm", 80, 80,
+        "nnnn" & "wnnwnnnnww" & "wnwnnwnnnw" & "wnn")>
+    <InlineData("EAN13", "4006381333931", "38.31 mm", 88, 56,
+        "111" & "3211" & "1123" & "1114" & "1411" & "3121" & "1222" & "11111" & "1411" & "1411" & "1411" & "3112" & "1411" & "2221" & "111")>
+    <InlineData("Code39", "A1", "26.10 mm", 80, 80,
+        "nwnnwnwnn" & "n" & "wnnnnwnnw" & "n" & "wnnwnnnnw" & "n" & "nwnnwnwnn")>
+    <InlineData("Code128", "AB1234", "37.29 mm", 80, 80,
+        "211214" & "111323" & "131123" & "113141" & "112232" & "131123" & "411131" & "2331112")>
+    Public Sub CodeWidthDrawsTheSymbologysBars(sym As String, value As String, length As String, quietLeft As Integer, quietRight As Integer, modules As String)
+        Dim f As FormMain = frmStartup
+        Dim boxes As New Dictionary(Of String, CheckBox) From {{"ITF", f.cbITF}, {"EAN13", f.cbEAN13}, {"Code39", f.cbCode39}, {"Code128", f.cbCode128}}
+        AppFixture.Click(f.LblBtn7)
+        AppFixture.Click(f.cbCodebreite)
+        AppFixture.Click(boxes(sym))
+        Dim cw As FormCodeWidth = f.MdiCodeWidth
+        Dim wide As Boolean = (sym = "ITF" OrElse sym = "Code39")
+        Dim runs As New List(Of Integer)
+        Dim text As String = ""
+        AppFixture.Ui(Sub()
+                          cw.dgvDPI.Rows(0).Cells(1).Value = "600"
+                          cw.dgvCode.Rows(0).Cells(1).Value = 0.339
+                          ' ITF and Code 39 rows: X, ratio, count, value, pairs; EAN 13 and Code 128: X, value.
+                          If wide Then cw.dgvCode.Rows(1).Cells(1).Value = 2.5
+                          cw.dgvCode.Rows(If(wide, 3, 1)).Cells(1).Value = value
+                          text = cw.lblCodeLength.Text
+                          Dim bmp As Bitmap = ModBarDraw.barImage
+                          Dim x As Integer = 0
+                          While x < bmp.Width
+                              Dim dark As Boolean = bmp.GetPixel(x, 0).R < 128
+                              Dim n As Integer = 0
+                              While x < bmp.Width AndAlso (bmp.GetPixel(x, 0).R < 128) = dark
+                                  n += 1
+                                  x += 1
+                              End While
+                              runs.Add(n)
+                          End While
+                      End Sub)
+        Assert.Equal(length, text)
+        Assert.True(cw.Visible And cw.PictureBox1.Visible And cw.PictureBox1.Image IsNot Nothing, "preview")
+        Assert.Equal(quietLeft, runs.First)
+        Assert.Equal(quietRight, runs.Last)
+        Dim read As String = String.Concat(runs.Skip(1).Take(runs.Count - 2).Select(Function(r) If(wide, If(r = 8, "n", If(r = 20, "w", "?")), (r \ 8).ToString)))
+        Assert.Equal(modules, read)
+        If sym = "Code128" Then
+            Assert.Equal({104, 33, 34, 99, 12, 34, 102}, ModBarDraw.barCodeValues)
+            Assert.Equal({"Start B", "A", "B", "Code C", "12", "34", "102"}, ModBarDraw.Code128CodeChars(ModBarDraw.barCodeValues))
+            Assert.Equal(7, cw.DGVCodes.Columns.Count)
+        End If
+    End Sub
+
+    ''' <summary>GS1: the tiles of the xps rows, a tile's text on click, a sub-menu button's text.</summary>
+    <Fact>
+    Public Sub GS1MenuAndSubMenuShowTheirTexts()
+        Dim f As FormMain = frmStartup
+        AppFixture.Click(f.LblBtn7)
+        AppFixture.Click(f.cbGS1)
+        Dim g As FormGS1 = f.MdiGS1
+        Dim tiles As List(Of ToolBoxMenu) = g.PanelItems.Controls.OfType(Of ToolBoxMenu).ToList
+        Assert.True(g.Visible)
+        Assert.Equal({"AI (00)", "AI (01)", "AI (10)", "AI (17)", "AI (21)"}, tiles.Select(Function(t) t.Label1.Text))
+        AppFixture.Click(tiles(3).Label2)
+        Assert.StartsWith("AI (17) Expiry date", g.RichTextBox1.Text)
+        Dim button As CheckBox = f.PanelLeftContentToolBox.Controls.OfType(Of CheckBox).Single(Function(c) c.Text = "GS1-128")
+        Assert.True(button.Visible)
+        AppFixture.Click(button)
+        Assert.StartsWith("GS1-128" & vbLf & "Code 128 with FNC1", g.RichTextBox1.Text)
+    End Sub
+
+    ''' <summary>Products: New with a template from the products folder, Edit, Delete, each in xps.</summary>
+    <Fact>
+    Public Sub ProductIsAddedEditedAndDeleted()
+        Dim f As FormMain = frmStartup
+        Dim template As String = IO.Path.GetFullPath(IO.Path.Combine(strProductPath, "t8template.rtf"))
+        IO.File.WriteAllText(template, "{\rtf1\ansi T8 template text\par}")
+        Dim line3 As String = "Writing"
+        Dim selecting As Boolean = False
+        Dim sql As String = "SELECT COUNT(*) FROM xps" & strSuffix & " WHERE xpsgroup = 1 AND xpscategory = 1 AND xpssubcategory = 3 AND xpsitem = 1 AND xpsitemname = 'T8 pens' AND xpssub1 = '400638' AND xpsdata = '1'"
+        AppFixture.Answer = Function(d As Form) As Boolean
+                                Dim p As FormProductXps = TryCast(d, FormProductXps)
+                                If p IsNot Nothing Then
+                                    If p.RichTextBox1.TextLength = 0 Then
+                                        If Not selecting Then
+                                            selecting = True
+                                            p.tbItemName.Text = "T8 pens"
+                                            p.tbText1.Text = "400638"
+                                            p.tbData.Text = "1"
+                                            p.BeginInvoke(New Action(AddressOf p.btnSelect.PerformClick))
+                                        End If
+                                        Return False
+                                    End If
+                                    p.tbText3.Text = line3
+                                    p.btnSave.PerformClick()
+                                    Return True
+                                End If
+                                ' The file dialog: the template's path into the file name box, then Open.
+                                Dim open As Button = AppFixture.AllControls(d).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                                If open IsNot Nothing Then
+                                    AppFixture.AllControls(d).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = template
+                                    open.PerformClick()
+                                    Return True
+                                End If
+                                Return AppFixture.AnswerYes(d)
+                            End Function
+        Try
+            AppFixture.Click(f.LblBtn7)
+            AppFixture.Click(f.cbProduct)
+            AppFixture.Click(f.MdiGS1.btnNew)
+            Assert.Equal(1, ModSQL.SQLGetInt(sql & " AND xpssub3 = 'Writing' AND xpstext LIKE '%T8 template text%'"))
+            Assert.Equal("T8 pens", MenuAct.xpsitemname)
+            line3 = "Office"
+            AppFixture.Click(f.MdiGS1.btnEdit)
+            Assert.Equal(1, ModSQL.SQLGetInt(sql & " AND xpssub3 = 'Office'"))
+            AppFixture.Click(f.MdiGS1.btnDelete)
+            Assert.Equal(0, ModSQL.SQLGetInt(sql))
+        Finally
+            AppFixture.Answer = AddressOf AppFixture.AnswerYes
+        End Try
+    End Sub
+End Class
