@@ -251,10 +251,12 @@ Partial Public Class FormMain
             Select Case ViewState
                 Case MainFormView.Analyses, MainFormView.Reports
                     ' The wait dialog is created after the worker starts, which is why the
-                    ' completion handler may have to wait for it.
+                    ' completion handler may have to wait for it. It stays up while the worker
+                    ' runs; RunWorkerCompleted closes it.
                     WaitDialog = New FormWaitDialog()
                     WaitDialog.lblMessage.Text = My.Resources.WaitDataText
                     Application.DoEvents()
+                    If BackgroundWorker1.IsBusy Then WaitDialog.ShowDialog(Me)
                 Case MainFormView.Process
             End Select
         End If
@@ -311,6 +313,7 @@ Partial Public Class FormMain
                 WaitDialog.DialogResult = Windows.Forms.DialogResult.OK
             End If
         Else
+            If WaitDialog IsNot Nothing Then WaitDialog.DialogResult = Windows.Forms.DialogResult.OK
             Select Case ViewState
                 Case MainFormView.Reports
                     If dtReports.Rows.Count > 0 Then

@@ -2234,8 +2234,7 @@ Module ModSQL
                            grade = AnsiGrade.D Or
                            grade = AnsiGrade.F Then
                         row.Delete()
-                    End If
-                    If Grades.NR Then
+                    ElseIf Grades.NR Then
                         cntNR += 1
                     Else
                         row.Delete()
