@@ -107,14 +107,7 @@ Module ModReport
 
         LoadReportData(DeviceID, ReportID)
         Generate(filename, DeviceID, ReportID, report.Rows(0))
-        If Not export Then
-            ' The viewer is the program the system opens PDF files with. Mono here fails to hand
-            ' the file on (Access denied) even with xdg-open; the PDF stays written then.
-            Try
-                Process.Start(filename)
-            Catch ex As System.ComponentModel.Win32Exception
-            End Try
-        End If
+        If Not export Then OpenDocument(filename)
         Return filename
     End Function
 

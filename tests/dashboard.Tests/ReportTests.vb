@@ -40,7 +40,13 @@ Public Class ReportTests
         For Each id As Integer In {301, 302}
             If ModSQL.GetDeviceRow(id)("active") = 0 Then AppFixture.Click(f.PanelLeftContentDevices.Controls.OfType(Of Label).First(Function(l) l.Tag = id AndAlso l.Text <> id.ToString))
         Next
+        ' Search texts left by other views are emptied, as a user leaving the boxes empty does.
         AppFixture.Ui(Sub()
+                          For Each tb As TextBox In {f.tbReference, f.tbReference2, f.tbCodeValue}
+                              tb.Select()
+                              tb.Text = ""
+                          Next
+                          f.btnSearch.Select()
                           f.dtpFrom.Value = #5/1/2030#
                           f.dtpTo.Value = #5/31/2030#
                       End Sub)
