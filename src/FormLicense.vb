@@ -53,8 +53,16 @@ Public Class FormLicense
             ' Marks the file as imported by swapping its extension within the same folder, e.g.
             ' C:\lic\a.lic becomes C:\lic\a.imp. File.Move throws if that target already exists.
             System.IO.File.Move(filename, System.IO.Path.Combine(System.IO.Path.GetDirectoryName(filename), System.IO.Path.GetFileNameWithoutExtension(filename) + ".imp"))
+            ' The licence check in New License refuses an unreadable key; it then counts as not
+            ' imported, as in LicenseCheck.
             If newLicenseId > 0 Then
-                thisLicense = New License(myLicense)
+                Try
+                    thisLicense = New License(myLicense)
+                Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is FormatException
+                    newLicenseId = 0
+                End Try
+            End If
+            If newLicenseId > 0 Then
                 Using f As New FormOKDialog(My.Resources.settingsRes.DlgLicenseImport + ": " + thisLicense.number.ToString(), My.Resources.settingsRes.DLGLicenseFile, MessageBoxButtons.OK)
                     f.ShowDialog(Me)
                 End Using

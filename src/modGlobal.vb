@@ -458,10 +458,12 @@ Module modGlobal
         LoadLicenses()
         License.Licensetable = dtlicenses
         License.licensed = False
-        txt = License.NextFree
+        ' NextFree reads the stored keys too, so a stored key that cannot be read is refused here
+        ' like an unreadable free one.
         Try
+            txt = License.NextFree
             license = New License(txt)
-        Catch ex As ArgumentException
+        Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is FormatException
             LogAdd(My.Resources.Licenses, My.Resources.LicenseFileWrong)
             MsgBox(My.Resources.LicenseWrong, MsgBoxStyle.Critical, My.Resources.LicenseError)
             Exit Function
