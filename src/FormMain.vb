@@ -482,6 +482,10 @@ Partial Public Class FormMain
                 End Using
             Else
                 MdiProcess.ExactReference = True 'exact match
+                If dtref.Rows.Count = 1 Then
+                    ProcessFilter.Reference = dtref.Rows(0)("Reference")
+                    tbReference.Text = ProcessFilter.Reference
+                End If
             End If
 
             MdiProcess.lblHeaderRefVal.Text = ProcessFilter.Reference
@@ -680,7 +684,9 @@ Partial Public Class FormMain
             Case MainFormView.Reports
                 SetFormFilter(ReportFilter)
             Case MainFormView.Analyses
-                SetFormFilter(AnalysisFilter)
+                ' The Analyses search uses ReportFilter (LoadPDFReport), so the view shows it.
+                SetFormFilter(ReportFilter)
+                AnalysisFilter.Filtered = False
             Case MainFormView.Process
                 SetFormFilter(ProcessFilter)
             Case Else

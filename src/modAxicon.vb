@@ -148,6 +148,9 @@ Module ModAxicon
         Dim dtReports As DataTable
         insertDB = GetDeviceRow(DeviceID)
         maxReportID = SQLGetInt("SELECT MAX(ReportID) FROM Reports", insertDB("dbms"), insertDB("dbconn"))
+        If maxReportID < 0 Then
+            maxReportID = 0
+        End If
         If maxReportID >= 0 Then
             dtReports = SQLTable("SELECT * FROM axicon WHERE ReportID > " + maxReportID.ToString(), insertDB("dbms"), insertDB("dbconn"))
             Dim culture As New System.Globalization.CultureInfo("de-DE")

@@ -207,12 +207,21 @@ Public Class AnalysisTests
                           f.MdiProcess.pflist.Add(New FormProcess.paramidx With {.param = Contrast, .Count = 1})
                           ProcessFilter.Reference = "T4-Prüf"
                       End Sub)
+        Dim period As Date() = {ProcessFilter.DateFrom, ProcessFilter.DateTo}
         Try
+            AppFixture.Ui(Sub()
+                              ProcessFilter.DateFrom = #5/1/2011#
+                              ProcessFilter.DateTo = #5/31/2011#
+                          End Sub)
             AppFixture.Click(f.LblBtn8)
             AppFixture.Click(f.lblMenu6)
             WaitSearch()
         Finally
-            AppFixture.Ui(Sub() ProcessFilter.Reference = "")
+            AppFixture.Ui(Sub()
+                              ProcessFilter.Reference = ""
+                              ProcessFilter.DateFrom = period(0)
+                              ProcessFilter.DateTo = period(1)
+                          End Sub)
         End Try
 
         Assert.Equal(MainFormView.Analyses, ViewState)
@@ -221,5 +230,17 @@ Public Class AnalysisTests
         ' Only the reference's report worse than A.
         Assert.Equal("SC", Headers())
         Assert.Equal({"2.6/61%"}, Cells())
+
+        ' The view shows the filter it searched with; cleared, every reference of the period is listed.
+        Assert.Equal("T4-Prüf", UiGet(Function() f.tbReference.Text))
+        Assert.Equal({#5/1/2011#, #5/31/2011#}, UiGet(Function() {f.dtpFrom.Value.Date, f.dtpTo.Value.Date}))
+        AppFixture.Ui(Sub()
+                          f.tbReference.Focus()
+                          f.tbReference.Text = ""
+                          f.btnSearch.Select()
+                      End Sub)
+        Choose({Contrast}, "A B C D F")
+        Search()
+        Assert.Equal({"1.1/30%", "2.6/61%", "3.9/82%"}, Cells())
     End Sub
 End Class

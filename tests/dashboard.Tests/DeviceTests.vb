@@ -2,8 +2,9 @@ Imports MySqlConnector
 
 ''' <summary>
 ''' Devices view: tiles, connection scan, sync from a Microscan database, an Axicon 1D and a REA
-''' CSV export, audit and calibration PDFs. Devices 600 (Microscan), 601 (Axicon 1D), 602 (REA) and
-''' 603 (Microscan without data, its database stopped by the scan test), each with a database of its own.
+''' CSV export, an Axicon 2D folder, audit and calibration PDFs. Devices 600 (Microscan), 601 (Axicon 1D),
+''' 602 (REA), 603 (Microscan without data, its database stopped by the scan test) and 604 (Axicon 2D),
+''' each with a database of its own.
 ''' </summary>
 <Collection("App")>
 Public Class DeviceTests
@@ -41,7 +42,7 @@ Public Class DeviceTests
         IO.Directory.CreateDirectory(dir)
         Dim reports As String = "(ReportID int, SectorID int, LclTime datetime, GmtTime datetime, X1 int, Y1 int, SizeX int, SizeY int, Thumbnail blob, Reference varchar(99) NOT NULL, OverallGrade varchar(99), DecodedText varchar(99)"
         Dim data As String = "CREATE TABLE ReportData (ReportID int, ParameterName varchar(99), ParameterValue varchar(99) NOT NULL, Category int, Sequence int);"
-        For Each d In {"ms", "ax", "rea", "off"}
+        For Each d In {"ms", "ax", "rea", "off", "ax2"}
             Exec(Db, "DROP DATABASE IF EXISTS " & Db & "_" & d & "; CREATE DATABASE " & Db & "_" & d)
         Next
         Dim microscan As String = "CREATE TABLE Reports " & reports & "); " & data &
@@ -75,6 +76,19 @@ Public Class DeviceTests
         Next
         IO.File.WriteAllLines(IO.Path.Combine(dir, "axicon.csv"), csv)
 
+        ' Axicon 2D: a CSV file a report, 39 quoted fields, into axicon with its ReportID; staging tables empty.
+        Dim dir2d As String = IO.Path.Combine(AppFixture.WorkDir, "dev2d")
+        For Each d In {"process", "reports", "error"}
+            IO.Directory.CreateDirectory(IO.Path.Combine(dir2d, d))
+        Next
+        Dim cols2d As String = "Code Symbology SymbologyExt Date Grade XDim BarGrowth BarGrowthX Ydim BarGrothY Height QRVersion QRError GradeSimple Rmin Rmax Contrast ECmin Modulation Defects Decodability Decode ANU GNU RM unEC CU FPD L1 L2 QZL1 QZL2 CTD AG Format Version Softwareversion Serialnumber Lastcalibration Scanfile"
+        Exec(Db & "_ax2", "CREATE TABLE axicon (ReportID int, " & String.Join(", ", cols2d.Split(" "c).Select(Function(c) c & " varchar(99)")) & "); CREATE TABLE Reports " & reports & "); " & data)
+        For Each r In {"1;10:20:00", "2;10:21:00"}
+            Dim v As String() = Enumerable.Repeat("10", 39).ToArray
+            v(0) = "AX2-DATA-" & r.Split(";"c)(0) : v(1) = "Data Matrix" : v(3) = "15.03.2024 " & r.Split(";"c)(1) : v(4) = "3.0/08/660"
+            IO.File.WriteAllLines(IO.Path.Combine(dir2d, "scan" & r.Split(";"c)(0) & ".csv"), {"Code", String.Join(",", v.Select(Function(x) """" & x & """"))})
+        Next
+
         ' REA: quoted fields, 233 a line; a single report takes its uuid from field 31.
         Exec(Db & "_rea", "CREATE TABLE Reports " & reports & ", MeasureError int, Uuid varchar(99)); " & data)
         Using bmp As New Bitmap(8, 8)
@@ -93,7 +107,7 @@ Public Class DeviceTests
 
         ' Registered as FormSettingsDevices saves them: devices, devicedb, date format (setting 7).
         Dim pass As String = encodeCipher("dashboard")
-        For Each d In {"600,'MS 600',1,'','','ms'", "601,'Axicon 601',6,'" & dir & "','axicon.csv','ax'", "602,'REA 602',9,'" & dir & "','rea.csv','rea'", "603,'Offline 603',4,'','','off'"}
+        For Each d In {"600,'MS 600',1,'','','ms'", "601,'Axicon 601',6,'" & dir & "','axicon.csv','ax'", "602,'REA 602',9,'" & dir & "','rea.csv','rea'", "603,'Offline 603',4,'','','off'", "604,'Axicon 604',12,'" & dir2d & "','','ax2'"}
             Dim f As String() = d.Split(","c)
             Exec(Db, "INSERT INTO devices (id, name, devicetyp, syncpath, syncfile) VALUES (" & String.Join(",", f.Take(5)) & ")")
             Exec(Db, "INSERT INTO devicedb (id, devid, dbname, dbserver, dbport, dbuser, dbpass, dbms) VALUES (" & f(0) & "," & f(0) & ",'" & Db & "_" & f(5).Trim("'"c) & "','localhost',3306,'dashboard','" & pass & "',0)")
@@ -215,17 +229,18 @@ Public Class DeviceTests
     <Fact>
     Public Sub SyncCopiesEveryReportWithItsDataOnce()
         SelectDevice(600)
+        WaitFor(Function() DbActive(604) = 1, "scan")
         For Each t In {"Reports", "ReportData", "AuditTrail", "CalibrationHistory"}
-            Exec(Db, "DELETE FROM " & t & " WHERE DeviceID BETWEEN 600 AND 603")
+            Exec(Db, "DELETE FROM " & t & " WHERE DeviceID BETWEEN 600 AND 604")
         Next
         For Each copied In {2, 0}
             Dim last As Integer = CInt(Exec(Db, "SELECT COALESCE(MAX(id), 0) FROM dashlog", True))
-            Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg REGEXP '^Device: 60[0-2] Reports: "
+            Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg REGEXP '^Device: 60[0-24] Reports: "
             AppFixture.Click(frmStartup.lblMenu5)
             WaitFor(Function() Not CType(GetType(ModSync).GetProperty("BGWSyncDevices", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), ComponentModel.BackgroundWorker).IsBusy, "sync")
-            Assert.Equal(3, Count(Db, "dashlog", logged & "'"))
-            Assert.Equal(3, Count(Db, "dashlog", logged & copied & " '"))
-            For Each d In {"600 ms", "601 ax", "602 rea"}
+            Assert.Equal(4, Count(Db, "dashlog", logged & "'"))
+            Assert.Equal(4, Count(Db, "dashlog", logged & copied & " '"))
+            For Each d In {"600 ms", "601 ax", "602 rea", "604 ax2"}
                 Dim id As String = d.Split(" "c)(0), dev As String = Db & "_" & d.Split(" "c)(1)
                 Assert.Equal(2, Count(dev, "Reports"))
                 Assert.Equal(2, Count(Db, "Reports", "DeviceID = " & id))
@@ -238,6 +253,8 @@ Public Class DeviceTests
         Assert.Equal("MS-DATA-2", Exec(Db, "SELECT DecodedText FROM Reports WHERE DeviceID = 600 AND ReportID = 2", True))
         Assert.Equal("uuid-rea-1", Exec(Db, "SELECT Uuid FROM Reports WHERE DeviceID = 602 AND ReportID = 1", True))
         Assert.Equal(1, Count(Db, "Reports", "DeviceID = 602 AND LENGTH(Thumbnail) > 0"))
+        Assert.Equal(#3/15/2024 10:21:00 AM#, Exec(Db, "SELECT LclTime FROM Reports WHERE DeviceID = 604 AND DecodedText = 'AX2-DATA-2'", True))
+        Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(AppFixture.WorkDir, "dev2d", "reports")).Length)
         Assert.Equal(0, Count(Db, "devices", "id BETWEEN 600 AND 602 AND lastsync IS NULL"))
     End Sub
 

@@ -124,6 +124,12 @@ Public Class ProcessTests
         Assert.Equal("T5P-ALPINE", f.MdiProcess.lblHeaderRefVal.Text)
         Assert.Equal("1", f.MdiProcess.GradePanelA.lblCount.Text)
         Assert.Equal("1", f.MdiProcess.lblVerifyCount.Text)
+
+        ' A part that matches one reference only takes that reference.
+        EnterReference("T5P-ALPI")
+        Assert.Equal("T5P-ALPINE", f.tbReference.Text)
+        Assert.Equal("T5P-ALPINE", f.MdiProcess.lblHeaderRefVal.Text)
+        Assert.Equal("1", f.MdiProcess.lblVerifyCount.Text)
     End Sub
 
     <Fact>
