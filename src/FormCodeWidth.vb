@@ -167,7 +167,7 @@ Public Class FormCodeWidth
                         dgvCode.Rows(3).Cells(1).Value = barvalue
                     Case CodeGridRow1D.BarValue
                         With dgvCode.Rows(3).Cells(1)
-                            If .Value Is Nothing Then
+                            If .Value Is Nothing OrElse IsDBNull(.Value) Then
                                 barvalue = ""
                                 .Value = barvalue
                             Else
@@ -188,21 +188,21 @@ Public Class FormCodeWidth
             Case CodeWidthView.EAN13
                 If e.RowIndex = CodeGridRow1DVar.BarValue Then
                     With dgvCode.Rows(1).Cells(1)
-                        If .Value Is Nothing Then
+                        If .Value Is Nothing OrElse IsDBNull(.Value) Then
                             barvalue = ""
                             .Value = barvalue
                         Else
                             barvalue = .Value.Trim
                         End If
                     End With
-                    If barvalue.Length < 13 Then barvalue = ("4012345678912" & barvalue).Substring(0, 13)
+                    If barvalue.Length < 13 Then barvalue = ("4012345678912" & barvalue).Substring(barvalue.Length)
                     ' Longer input is cut to its first 13 characters.
                     If barvalue.Length > 13 Then barvalue = barvalue.Substring(0, 13)
                     dgvCode.Rows(1).Cells(1).Value = barvalue
                 End If
             Case CodeWidthView.Code128
                 With dgvCode.Rows(1).Cells(1)
-                    If .Value Is Nothing Then
+                    If .Value Is Nothing OrElse IsDBNull(.Value) Then
                         barvalue = ""
                         .Value = barvalue
                     Else
@@ -730,6 +730,8 @@ Public Class FormCodeWidth
         '
         If BarReady Then
             Dim sym As KnownSymbologies
+            ' The preview shown so far; only the PictureBox holds it, so it is disposed once replaced.
+            Dim oldpicture As Image = PictureBox1.Image
             If barvalue.Length > 0 Then
                 Select Case CodeWidthState
                     Case CodeWidthView.ITF
@@ -773,6 +775,7 @@ Public Class FormCodeWidth
                 PictureBox1.Visible = False
                 PictureBox1.Image = Nothing
             End If
+            If oldpicture IsNot Nothing Then oldpicture.Dispose()
 
             'top and bottom draw
             PanelCodeTop.Invalidate()
@@ -1515,7 +1518,9 @@ Public Class FormCodeWidth
 
     Private Sub listView_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) Handles ListViewModuls.DrawColumnHeader, ListViewXModul.DrawColumnHeader, ListViewDots.DrawColumnHeader, ListViewHeight.DrawColumnHeader
         Dim myRect As Rectangle = New Rectangle(e.Bounds.Left, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height)
-        e.Graphics.FillRectangle(New SolidBrush(myColor.LabelBackColor), myRect)
+        Dim mybrush As New SolidBrush(myColor.LabelBackColor)
+        e.Graphics.FillRectangle(mybrush, myRect)
+        mybrush.Dispose()
         ' Headers always use the 8-pt font, whatever fontlabel is.
         TextRenderer.DrawText(e.Graphics, e.Header.Text, myColor.Font8, myRect, myColor.LabelForeColor)
     End Sub
@@ -1533,6 +1538,7 @@ Public Class FormCodeWidth
             mybrush = New SolidBrush(myColor.db_lightgray)
         End If
         e.Graphics.FillRectangle(mybrush, e.Bounds)
+        mybrush.Dispose()
         Dim mysize As SizeF = TextRenderer.MeasureText(e.SubItem.Text, fontlabel)
         ' Text is right-aligned, 13 px from the right edge.
         TextRenderer.DrawText(e.Graphics, e.SubItem.Text, fontlabel, New Point(CInt(e.Bounds.Left + e.Bounds.Width - mysize.Width - 13), e.Bounds.Top), Color.Black)
@@ -1551,10 +1557,13 @@ Public Class FormCodeWidth
                 mybrush = New SolidBrush(myColor.db_lightgray)
             End If
             e.Graphics.FillRectangle(mybrush, e.Bounds)
+            mybrush.Dispose()
         End If
         'Abweichung in mm unter 0,01 gruen markieren
         If e.ColumnIndex = 6 AndAlso Convert.ToDouble(e.SubItem.Text) < 0.01 Then
-            e.Graphics.FillRectangle(New SolidBrush(myColor.db_green), e.Bounds)
+            mybrush = New SolidBrush(myColor.db_green)
+            e.Graphics.FillRectangle(mybrush, e.Bounds)
+            mybrush.Dispose()
         End If
         mysize = TextRenderer.MeasureText(e.SubItem.Text, myFont)
         TextRenderer.DrawText(e.Graphics, e.SubItem.Text, myFont, New Point(CInt(e.Bounds.Left + e.Bounds.Width - mysize.Width - 13), e.Bounds.Top), myColor.PanelForeColor)
@@ -1573,13 +1582,16 @@ Public Class FormCodeWidth
                 mybrush = New SolidBrush(myColor.db_lightgray)
             End If
             e.Graphics.FillRectangle(mybrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            mybrush.Dispose()
         End If
         mysize = TextRenderer.MeasureText(e.SubItem.Text, myFont)
         TextRenderer.DrawText(e.Graphics, e.SubItem.Text, myFont, New Point(CInt(e.Bounds.Left + e.Bounds.Width - mysize.Width - 13), e.Bounds.Top), Color.Black)
+        If e.Item.Selected Then myFont.Dispose()
     End Sub
     Private Sub ListViewHeight_DrawSubItem(sender As Object, e As DrawListViewSubItemEventArgs) Handles ListViewHeight.DrawSubItem
         Dim mybrush As Brush = New SolidBrush(myColor.PanelBackColor)
         e.Graphics.FillRectangle(mybrush, e.Bounds)
+        mybrush.Dispose()
         Dim mysize As SizeF = TextRenderer.MeasureText(e.SubItem.Text, fontlabel)
         TextRenderer.DrawText(e.Graphics, e.SubItem.Text, fontlabel, New Point(CInt(e.Bounds.Left + (e.Bounds.Width - mysize.Width) / 2), e.Bounds.Top), Color.Black)
     End Sub
@@ -1630,10 +1642,11 @@ Public Class FormCodeWidth
             Dim mysize As Size = New Size(CInt(PictureBox1.Image.Width / myRatioMax), CInt(PictureBox1.Image.Height / myRatioMax))
             mybrush = New SolidBrush(myColor.db_darkgray)
             mypen = New Pen(mybrush, 2)
+            Dim mycap As New Drawing2D.AdjustableArrowCap(6, 4, True)
             mypen.StartCap = Drawing2D.LineCap.Custom
-            mypen.CustomStartCap = New Drawing2D.AdjustableArrowCap(6, 4, True)
+            mypen.CustomStartCap = mycap
             mypen.EndCap = Drawing2D.LineCap.Custom
-            mypen.CustomEndCap = New Drawing2D.AdjustableArrowCap(6, 4, True)
+            mypen.CustomEndCap = mycap
             'right boarder below label
             myTop = lblBarWidth.Top + lblBarWidth.Height + 10
             ' Skipped when all three are zero, since the divisions below would then be by zero.
@@ -1653,6 +1666,9 @@ Public Class FormCodeWidth
                 myRight = CInt(myLeft + mysize.Width * QZR / (QZL + BarWidth + QZR))
                 e.Graphics.DrawLine(mypen, myLeft, myTop, myRight, myTop)
             End If
+            mypen.Dispose()
+            mycap.Dispose()
+            mybrush.Dispose()
         End If
 
     End Sub
@@ -1678,11 +1694,12 @@ Public Class FormCodeWidth
             'left boarder in middle of label CodeLength
             mybrush = New SolidBrush(myColor.db_darkgray)
             myPen = New Pen(myColor.db_darkgray, 2)
+            Dim mycap As New Drawing2D.AdjustableArrowCap(6, 4, True)
             myPen.StartCap = Drawing2D.LineCap.Custom
-            myPen.CustomStartCap = New Drawing2D.AdjustableArrowCap(6, 4, True)
+            myPen.CustomStartCap = mycap
             myPen2 = New Pen(myColor.db_darkgray, 2)
             myPen2.EndCap = Drawing2D.LineCap.Custom
-            myPen2.CustomEndCap = New Drawing2D.AdjustableArrowCap(6, 4, True)
+            myPen2.CustomEndCap = mycap
 
             myTop = CInt((lblCodeLength.Height) / 2 + lblCodeLength.Top)
             myLeft = CInt((PanelCodeBottom.Width - mysize.Width) / 2)
@@ -1691,6 +1708,10 @@ Public Class FormCodeWidth
             myRight = PanelCodeBottom.Width - myLeft - 1
             e.Graphics.DrawLine(myPen, myLeft, myTop, lblCodeLength.Left, myTop)
             e.Graphics.DrawLine(myPen2, lblCodeLength.Left + lblCodeLength.Width, myTop, myRight, myTop)
+            myPen.Dispose()
+            myPen2.Dispose()
+            mycap.Dispose()
+            mybrush.Dispose()
 
         End If
 
@@ -1726,6 +1747,8 @@ Public Class FormCodeWidth
         ' The 5 px frame uses the fore colour, so it turns green or red together with the text set
         ' in lblSuited.
         e.Graphics.DrawRectangle(myPen, 0, 0, lblSuited1.Width, lblSuited1.Height)
+        myPen.Dispose()
+        mybrush.Dispose()
     End Sub
     Private Sub FormCodeWidth_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If Me.WindowState <> FormWindowState.Minimized Then

@@ -228,6 +228,7 @@ Module ModBarDraw
     ''' Code 39). The height follows aspect (width / height). Nothing when value can't be encoded.
     ''' </summary>
     Public Function DrawBars2(sym As KnownSymbologies, value As String, dpi As Integer, xmodul As Double, ratio As Double, aspect As Double) As Bitmap
+        If barImage IsNot Nothing Then barImage.Dispose()
         barImage = Nothing
         Dim modules As List(Of Double) = BarModules(sym, value, ratio)
         If modules Is Nothing Then Return Nothing

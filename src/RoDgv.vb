@@ -19,7 +19,7 @@ Public Class RoDgv
             End If
         Next
         If Not NextEdit Then
-            col = 0
+            col = -1
             row = row + 1
             While row < Me.RowCount
                 While col < Me.ColumnCount
@@ -31,7 +31,7 @@ Public Class RoDgv
                 End While
                 If NextEdit Then Exit While
                 row = row + 1
-                col = 0
+                col = -1
             End While
         End If
     End Function
@@ -41,7 +41,7 @@ Public Class RoDgv
     ''' </summary>
     Private Function PrevEdit(ByRef row As Integer, ByRef col As Integer) As Boolean
         PrevEdit = False
-        For c As Integer = 0 To col - 1
+        For c As Integer = col - 1 To 0 Step -1
             If Not Me.Rows(row).Cells(c).ReadOnly Then
                 col = c
                 PrevEdit = True
@@ -68,6 +68,7 @@ Public Class RoDgv
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
         Dim kc As Keys = (keyData And Keys.KeyCode)
+        If Me.CurrentCell Is Nothing Then Return MyBase.ProcessDialogKey(keyData)
         Dim r As Integer = Me.CurrentCell.RowIndex
         Dim c As Integer = Me.CurrentCell.ColumnIndex
 
@@ -111,6 +112,7 @@ Public Class RoDgv
     ''' reachable.
     ''' </summary>
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
+        If Me.CurrentCell Is Nothing Then Return MyBase.ProcessDataGridViewKey(e)
         Dim r As Integer = Me.CurrentCell.RowIndex
         Dim c As Integer = Me.CurrentCell.ColumnIndex
 

@@ -17,7 +17,7 @@ Friend NotInheritable Class Symbologies
     Private Shared _ean13 As New Symbology(KnownSymbologies.EAN13, SymbologyTyp.Bar1D, "EAN 13")
     Private Shared _ean8 As New Symbology(KnownSymbologies.EAN8, SymbologyTyp.Bar1D, "EAN 8")
     Private Shared _gs1datamatrix As New Symbology(KnownSymbologies.GS1DataMatrix, SymbologyTyp.Bar2D, "GS1 Data Matrix")
-    Private Shared _gs1128 As New Symbology(KnownSymbologies.GS1128, SymbologyTyp.Bar2D, "GS1-128")
+    Private Shared _gs1128 As New Symbology(KnownSymbologies.GS1128, SymbologyTyp.Bar1D, "GS1-128")
     Private Shared _itf As New Symbology(KnownSymbologies.ITF, SymbologyTyp.Bar1D, "ITF")
     Private Shared _itf14 As New Symbology(KnownSymbologies.ITF14, SymbologyTyp.Bar1D, "ITF 14")
     Private Shared _qrcode As New Symbology(KnownSymbologies.QRCode, SymbologyTyp.Bar2D, "QR Code")
@@ -221,9 +221,9 @@ Friend NotInheritable Class Symbologies
                 Return KnownSymbologies.DataMatrix
             Case "Datamatrix"
                 Return KnownSymbologies.DataMatrix
-            Case "EAN-13"
+            Case "EAN-13", _ean13.Name
                 Return KnownSymbologies.EAN13
-            Case "EAN-8"
+            Case "EAN-8", _ean8.Name
                 Return KnownSymbologies.EAN8
             Case _gs1datamatrix.Name
                 Return KnownSymbologies.GS1DataMatrix
@@ -235,7 +235,7 @@ Friend NotInheritable Class Symbologies
                 Return KnownSymbologies.ITF
             Case "Interleaved 2 of 5"
                 Return KnownSymbologies.ITF
-            Case "ITF-14"
+            Case "ITF-14", _itf14.Name
                 Return KnownSymbologies.ITF14
             ' The accepted inputs for these types come from the display names, so they do not
             ' depend on the literals further up.

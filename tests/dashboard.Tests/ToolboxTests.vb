@@ -60,6 +60,96 @@ Public Class ToolboxTests
         End If
     End Sub
 
+    ''' <summary>
+    ''' Characters row: a short EAN 13 value keeps the digits typed, filled in front from the default;
+    ''' a cleared cell (the grid stores DBNull) gives the default or an empty value, and later edits still count.
+    ''' </summary>
+    <Fact>
+    Public Sub CodeWidthKeepsAShortOrClearedValue()
+        Dim f As FormMain = frmStartup
+        AppFixture.Click(f.LblBtn7)
+        AppFixture.Click(f.cbCodebreite)
+        AppFixture.Click(f.cbEAN13)
+        Dim cw As FormCodeWidth = f.MdiCodeWidth
+        Dim ean As New List(Of String)
+        AppFixture.Ui(Sub()
+                          cw.dgvCode.Rows(1).Cells(1).Value = "12345"
+                          ean.Add(cw.dgvCode.Rows(1).Cells(1).Value.ToString)
+                          cw.dgvCode.Rows(1).Cells(1).Value = DBNull.Value
+                          ean.Add(cw.dgvCode.Rows(1).Cells(1).Value.ToString)
+                          cw.dgvCode.Rows(1).Cells(1).Value = "4006381333931"
+                          ean.Add(cw.dgvCode.Rows(1).Cells(1).Value.ToString)
+                      End Sub)
+        Assert.Equal({"4567891212345", "4012345678912", "4006381333931"}, ean)
+        AppFixture.Click(f.cbITF)
+        Dim itf As New List(Of String)
+        AppFixture.Ui(Sub()
+                          cw.dgvCode.Rows(3).Cells(1).Value = DBNull.Value
+                          itf.Add(cw.dgvCode.Rows(3).Cells(1).Value.ToString)
+                          cw.dgvCode.Rows(3).Cells(1).Value = "1234"
+                          itf.Add(cw.dgvCode.Rows(2).Cells(1).Value.ToString)
+                      End Sub)
+        Assert.Equal({"", "4"}, itf)
+        Assert.True(cw.PictureBox1.Visible And cw.PictureBox1.Image IsNot Nothing, "preview")
+    End Sub
+
+    ''' <summary>
+    ''' The code grid's keys: Left goes to the nearest editable cell on the left, Tab from a row's last
+    ''' editable cell to a next row whose only editable cell is column 0, and a key in an empty grid.
+    ''' </summary>
+    <Fact>
+    Public Sub CodeGridKeysReachTheNearestEditableCell()
+        Dim cells As New List(Of String)
+        Dim threw As Exception = Nothing
+        AppFixture.Ui(Sub()
+                          Dim form As New Form
+                          Dim grid As New RoDgv
+                          Dim empty As New RoDgv
+                          form.Controls.Add(grid)
+                          form.Controls.Add(empty)
+                          Dim key As Reflection.MethodInfo = GetType(RoDgv).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                          Try
+                              form.Show()
+                              For c As Integer = 0 To 2
+                                  grid.Columns.Add("c" & c, "c" & c)
+                                  empty.Columns.Add("c" & c, "c" & c)
+                              Next
+                              grid.AllowUserToAddRows = False
+                              empty.AllowUserToAddRows = False
+                              grid.Rows.Add(3)
+                              grid.Rows(1).Cells(1).ReadOnly = True
+                              grid.Rows(1).Cells(2).ReadOnly = True
+                              grid.Rows(2).ReadOnly = True
+                              grid.CurrentCell = grid.Rows(0).Cells(2)
+                              key.Invoke(grid, New Object() {Keys.Left})
+                              cells.Add(grid.CurrentCell.RowIndex & "," & grid.CurrentCell.ColumnIndex)
+                              grid.CurrentCell = grid.Rows(0).Cells(2)
+                              key.Invoke(grid, New Object() {Keys.Tab})
+                              cells.Add(grid.CurrentCell.RowIndex & "," & grid.CurrentCell.ColumnIndex)
+                              Try
+                                  key.Invoke(empty, New Object() {Keys.Escape})
+                              Catch ex As Exception
+                                  threw = ex
+                              End Try
+                          Finally
+                              form.Close()
+                          End Try
+                      End Sub)
+        Assert.Equal({"0,1", "1,0"}, cells)
+        Assert.Null(threw)
+    End Sub
+
+    ''' <summary>Each symbology's display name maps back to it, the old spellings still do, and each kind agrees with Typ.</summary>
+    <Fact>
+    Public Sub SymbologyNamesMapBackAndKindsAgree()
+        For Each k As KnownSymbologies In [Enum].GetValues(GetType(KnownSymbologies))
+            Dim s As Symbology = CType(GetType(Symbologies).GetProperty(k.ToString, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).GetValue(Nothing), Symbology)
+            Assert.Equal(k, Symbologies.fromName(Symbologies.Name(k)))
+            Assert.Equal(Symbologies.Typ(k), s.Typ)
+        Next
+        Assert.Equal({KnownSymbologies.EAN13, KnownSymbologies.EAN8, KnownSymbologies.ITF14}, {Symbologies.fromName("EAN-13"), Symbologies.fromName("EAN-8"), Symbologies.fromName("ITF-14")})
+    End Sub
+
     ''' <summary>GS1: the tiles of the xps rows, a tile's text on click, a sub-menu button's text.</summary>
     <Fact>
     Public Sub GS1MenuAndSubMenuShowTheirTexts()
