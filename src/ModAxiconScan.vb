@@ -174,6 +174,7 @@ Module ModAxiconScan
         Dim barPn As New Pen(Color.Gray, 1)
         barPn.DashPattern = DashValues
 
+        ScanGraphics.Dispose()
         ScanGraphics = Graphics.FromImage(ScanImage)
 
         rect.X = 0
@@ -191,5 +192,7 @@ Module ModAxiconScan
                 ScanGraphics.FillRectangle(Brushes.Black, rect)
             End If
         Next
+        ScanGraphics.Dispose()
+        barPn.Dispose()
     End Sub
 End Module

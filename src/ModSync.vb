@@ -71,6 +71,7 @@ Module ModSync
         Dim iRows As Integer = 0
         Dim iMax As Integer
         Dim iMaxDash As Integer
+        Dim iImport As Integer = 0
         Dim row As DataRow = GetDeviceRow(DeviceID)
 
         If row Is Nothing Then Return 0
@@ -78,7 +79,7 @@ Module ModSync
 
         If row("manid") = Manufacturer.Axicon Then
             If row("DevId") = 12 Then
-                AxiconRead2D(DeviceID, Path.Combine(New String() {row("syncpath")}))
+                iImport = AxiconRead2D(DeviceID, Path.Combine(New String() {row("syncpath")}))
                 AxiconReportInsert2D(DeviceID)
             Else
                 AxiconRead(DeviceID, Path.Combine(row("syncpath"), row("syncfile")))
@@ -87,7 +88,7 @@ Module ModSync
         End If
 
         If row("manid") = Manufacturer.Rea Then
-            REARead(DeviceID, Path.Combine(row("syncpath"), row("syncfile")))
+            iImport = REARead(DeviceID, Path.Combine(row("syncpath"), row("syncfile")))
         End If
 
         iMax = GetMaxReport(DeviceID)
@@ -114,6 +115,8 @@ Module ModSync
 
         SetDeviceUpdate(DeviceID)
 
+        ' An import error (-1) shows in the sync log row in place of the count.
+        If iImport < 0 Then Return iImport
         Return iRows
 
     End Function
@@ -177,7 +180,7 @@ Module ModSync
             If i < c - 1 Then sql += ", "
         Next
 
-        iRows = SQLExec(sql)
+        If c > 0 Then iRows = SQLExec(sql)
         Dim report = GetUserSetting(userid, UserSections.Devices, UserKeys.Export, DeviceID)
         If report.Length = 0 Then report = strExportName
         If row("export") Then SaveReport(report, DeviceID, ReportID)

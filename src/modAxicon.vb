@@ -1,23 +1,29 @@
 Module ModAxicon
 
     Public Function AxiconRead2D(ByVal DeviceID As Integer, ByVal CSVPath As String)
+        AxiconRead2D = 0
         Try
             Dim CSVFile As String
             ' Read all files in the directory with csv extension
             For Each CSVFile In System.IO.Directory.GetFiles(CSVPath, "*.csv")
                 Dim f As String
                 f = System.IO.Path.GetFileName(CSVFile)
-                System.IO.File.Move(CSVFile, System.IO.Path.Combine(CSVPath, "process", f))
-                If (CInt(AxiconFile2D(DeviceID, System.IO.Path.Combine(CSVPath, "process", f))) > 0) Then
-                    System.IO.File.Move(System.IO.Path.Combine(CSVPath, "process", f), System.IO.Path.Combine(CSVPath, "reports", f))
-                Else
-                    System.IO.File.Move(System.IO.Path.Combine(CSVPath, "process", f), System.IO.Path.Combine(CSVPath, "error", f))
-                End If
+                ' A file that fails goes to error like one that does not parse, and the next file follows; -1 tells the caller.
+                Try
+                    System.IO.File.Move(CSVFile, System.IO.Path.Combine(CSVPath, "process", f))
+                    If (CInt(AxiconFile2D(DeviceID, System.IO.Path.Combine(CSVPath, "process", f))) > 0) Then
+                        System.IO.File.Move(System.IO.Path.Combine(CSVPath, "process", f), System.IO.Path.Combine(CSVPath, "reports", f))
+                    Else
+                        System.IO.File.Move(System.IO.Path.Combine(CSVPath, "process", f), System.IO.Path.Combine(CSVPath, "error", f))
+                    End If
+                Catch ex As Exception
+                    AxiconRead2D = -1
+                    If System.IO.File.Exists(System.IO.Path.Combine(CSVPath, "process", f)) And Not System.IO.File.Exists(System.IO.Path.Combine(CSVPath, "error", f)) Then System.IO.File.Move(System.IO.Path.Combine(CSVPath, "process", f), System.IO.Path.Combine(CSVPath, "error", f))
+                End Try
             Next
         Catch ex As Exception
-
+            AxiconRead2D = -1
         End Try
-        Return 0
     End Function
 
     Public Function AxiconFile2D(ByVal DeviceID As Integer, ByVal CSVFile As String)
@@ -58,7 +64,7 @@ Module ModAxicon
         AbortFlag = False
 
         length = line.Length
-        If (line(0) = """" And line(length - 1) = """") Then
+        If (length > 0 AndAlso line(0) = """" AndAlso line(length - 1) = """") Then
 
             While i < length
                 If line(i) = """" Then
@@ -256,8 +262,8 @@ Module ModAxicon
         Dim insertDB As DataRow
         Dim RMINPERCENT As Single
         Dim RMAXPERCENT As Single
-        Dim RMAXMINPERCENT As Integer
-        Dim GT As Integer
+        Dim RMAXMINPERCENT As Single
+        Dim GT As Single
         RMINPERCENT = GradePercent2D(RepRow.Item("RMin"))
         RMAXPERCENT = Percent2D(RepRow.Item("RMax"))
         RMAXMINPERCENT = RMAXPERCENT - RMINPERCENT
@@ -489,7 +495,9 @@ Module ModAxicon
         DateFormat = GetUserSetting(0, UserSections.Devices, 7, DeviceID)
         Dim culture As New Globalization.CultureInfo(GetDateLocale(DateFormat))
         Dim sqlString As String = ""
-        sqlString = "SELECT a.*, CONCAT(substring(a.Date,7,4), SUBSTRING(a.Date,4,2), SUBSTRING(a.Date,1,2), SUBSTRING(a.time,1,2), SUBSTRING(a.Time,4,2), SUBSTRING(a.Time,7,2)) AS orderdate FROM axicon AS a LEFT JOIN Reports AS r "
+        ' Month and day of the order key and the join as the device writes them (1: mm/dd/yyyy, else dd.mm.yyyy).
+        Dim monthday As String = If(DateFormat = 1, "SUBSTRING(a.Date,1,2), SUBSTRING(a.Date,4,2)", "SUBSTRING(a.Date,4,2), SUBSTRING(a.Date,1,2)")
+        sqlString = "SELECT a.*, CONCAT(substring(a.Date,7,4), " & monthday & ", SUBSTRING(a.time,1,2), SUBSTRING(a.Time,4,2), SUBSTRING(a.Time,7,2)) AS orderdate FROM axicon AS a LEFT JOIN Reports AS r "
         If (insertDB("dbms") = DBMS.MSSQL) Then
             If DateFormat = 1 Then
                 sqlString = sqlString & " ON r.LclTime = CONVERT(DATETIME, CONCAT(CONVERT(CHAR ,CONVERT(DATE, a.Date,101)),a.Time)) "
@@ -498,7 +506,7 @@ Module ModAxicon
             End If
 
         Else
-            sqlString = sqlString & " ON r.LclTime = timestamp(str_to_date(concat(a.Date,' ',a.Time),'%d.%m.%Y %H:%i:%s')) "
+            sqlString = sqlString & " ON r.LclTime = timestamp(str_to_date(concat(a.Date,' ',a.Time),'" & If(DateFormat = 1, "%m/%d/%Y", "%d.%m.%Y") & " %H:%i:%s')) "
         End If
 
         sqlString = sqlString & " WHERE r.LclTime IS NULL AND a.date <> '' AND a.time <> ''"

@@ -31,6 +31,8 @@ Module ModREAreports
             Else
                 If charat = Chr(59) Then
                     tol = tol & ChrW(166)
+                Else
+                    tol = tol & charat
                 End If
             End If
         Next
@@ -54,6 +56,7 @@ Module ModREAreports
         Dim currfrom As Integer
         Dim currto As Integer
         Dim currrepid As Integer
+        Dim failed As Boolean = False
 
         Dim Recs As Integer = 0
         REARead = Recs
@@ -99,6 +102,7 @@ insertnew:
                             ' process report without multisymbol results (multiple overall grades)
                             If currid.Length > 0 Then
                                 currrepid = REAReportInsertRow(i, lines, currfrom, currto, DeviceID)
+                                If currrepid > 0 Then Recs = Recs + 1 Else failed = True
                                 currid = ""
                             End If
 
@@ -126,8 +130,9 @@ insertnew:
 
                         End If
 
-                        If currrepid > 0 Then
-                            Recs = Recs + 1
+                        If currrepid <> 0 Then
+                            If currrepid > 0 Then Recs = Recs + 1 Else failed = True
+                            currrepid = 0
                         End If
                     End If
                 Next
@@ -135,14 +140,20 @@ insertnew:
                 'save last report which is not yet written
                 If currid.Length > 0 Then
                     currrepid = REAReportInsertRow(num - 1, lines, currfrom, currto, DeviceID)
+                    If currrepid > 0 Then Recs = Recs + 1 Else failed = True
                     currid = ""
                 End If
             End If
 
-            MyREASQLConn.Close()
         Catch ex As Exception
+            failed = True
+        Finally
+            If MyREASQLConn IsNot Nothing Then MyREASQLConn.Close()
+            If MSREASQLConn IsNot Nothing Then MSREASQLConn.Close()
         End Try
 
+        ' An import error gives -1, as the SQL functions do.
+        If failed Then Recs = -1
         REARead = Recs
     End Function
 
@@ -208,7 +219,7 @@ insertnew:
             End If
             SQLStmt = SQLStmt & "'" & ModSQL.SQLStrReplace(fields(14 + vinc)) & "',"
             SQLStmt = SQLStmt & " 0,"
-            If lstop > lstart Then
+            If fields(32 + vinc).Trim.Length > 0 Then
                 SQLStmt = SQLStmt & "'" & ModSQL.SQLStrReplace(fields(32 + vinc)) & "')"
             Else
                 SQLStmt = SQLStmt & "'" & ModSQL.SQLStrReplace(fields(31 + vinc)) & "')"
@@ -216,13 +227,14 @@ insertnew:
 
             REAReportInsertRow = REASQLExec(SQLStmt)
 
+            Dim thumb As System.Drawing.Image = Nothing
             Try
-                Dim thumb As System.Drawing.Image
                 Dim thumbfile As Boolean = IO.File.Exists(IO.Path.Combine(fields(100 + vinc), fields(101 + vinc)))
-                thumb = Nothing
                 If thumbfile Then thumb = Image.FromFile(IO.Path.Combine(fields(100 + vinc), fields(101 + vinc)))
                 If Not thumb Is Nothing Then UpdateThumbnail(DeviceID, RepID, thumb, MyREASQLConn)
             Catch ex As Exception
+            Finally
+                If Not thumb Is Nothing Then thumb.Dispose()
             End Try
 
             If REAReportInsertRow = 1 Then
@@ -233,6 +245,7 @@ insertnew:
                 End If
             End If
         Catch ex As Exception
+            REAReportInsertRow = -1
         End Try
 
         Return REAReportInsertRow
@@ -356,7 +369,7 @@ insertnew:
 
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 3, "Symbology", fields(13 + vinc), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 4, "Decoded text", fields(14 + vinc), DeviceID)
-        If fields(82 + vinc).Trim = String.Empty Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 5, "Xdim", Rmin.ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
+        If fields(82 + vinc).Trim <> String.Empty Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 5, "Xdim", Rmin.ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 7, "Min Reflect", PassFailTest(decodedCW <= 0.5 * Rmax), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 8, "Minimum EC", PassFailTest(CInt(Rg) >= 15), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 9, "Decode", PassFailTest(fields(35 + vinc) = "4"), DeviceID)
@@ -432,7 +445,7 @@ insertnew:
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 3, "Symbology", fields(13 + vinc), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 4, "Decoded text", fields(14 + vinc), DeviceID)
 
-        If Double.TryParse(fields(82 + vinc), vald) Then
+        If Double.TryParse(fields(82 + vinc), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, vald) Then
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 5, "Xdim", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
         If fields(49 + vinc).Trim.Length > 0 Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 7, "Min Reflect", PassFailTest(fields(49 + vinc) = "4"), DeviceID)
@@ -459,16 +472,16 @@ insertnew:
         SQLStmt = SQLStmt & REAReportDataMeasureInsert(RepID, 3, 23, "Reflectance margin", fields(129 + vinc), "", DeviceID)
         SQLStmt = SQLStmt & REAReportDataPercentInsert(RepID, 3, 24, "Contrast uniformity", fields(130 + vinc), DeviceID)
 
-        If Double.TryParse(fields(153 + vinc), vald) Then
+        If Double.TryParse(fields(153 + vinc), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, vald) Then
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 3, 25, "Cell height", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
-        If Double.TryParse(fields(152 + vinc), vald) Then
+        If Double.TryParse(fields(152 + vinc), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, vald) Then
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 3, 26, "Cell width", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
-        If Double.TryParse(fields(141 + vinc), vald) Then
+        If Double.TryParse(fields(141 + vinc), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, vald) Then
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 3, 27, "X print growth", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
-        If Double.TryParse(fields(144 + vinc), vald) Then
+        If Double.TryParse(fields(144 + vinc), System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, vald) Then
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 3, 28, "Y print growth", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 3, 29, "Total CW", fields(93 + vinc).Trim, DeviceID)
@@ -517,7 +530,7 @@ insertnew:
         Dim prz As Integer
 
         val = ""
-        If Double.TryParse(ValueIso, iso) Then
+        If Double.TryParse(ValueIso, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, iso) Then
             val = iso.ToString("0.0")
         End If
         If Integer.TryParse(ValuePrz, prz) Then

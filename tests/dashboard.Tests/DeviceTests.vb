@@ -64,44 +64,50 @@ Public Class DeviceTests
               INSERT INTO CalibrationHistory VALUES ('2024-03-13 07:00:00','2024-03-13 06:00:00','op1','Calib Operator','0.90','80','0.75','85','CAL-SN-777',12.5),
                                                     ('2023-01-02 07:00:00','2023-01-02 06:00:00','op1','Old Operator','0.90','80','0.75','85','CAL-SN-OLD',12.5);")
 
-        ' Axicon 1D: the 57 CSV columns go to axicon, then to Reports and ReportData (dd.mm.yyyy dates).
+        ' Axicon 1D: the 57 CSV columns go to axicon, then to Reports and ReportData (mm/dd/yyyy dates, the
+        ' later day in the earlier month: report 1 is AX-1).
         Dim axcols As String = "Code Product Reference ScanFile Date Time UIVersion SerialNumber Aperture Wavelength LastCalISO Grade GradeANSI ApertureRefNum NumScans Symbology XDim Ratio Encodation NumElements_1 PCS Gain Tolerance MAgOrRatio StructureOKPass StructureOKFail CDOKPass CDOKFail LeftMarginOKPass LeftMarginOKFail RightMarginOKPass RightMarginOKFail GradeInfo RMin RMax SymbolContrast MinEdgeContrast Modulation Defects Decodability Decode RMinPercent RMaxPercent Threshold_1 SymbolContrastPercent MinEdgeContrastPercent ModulationPercent DefectsPercent DecodabilityPercent DecodePercent RMinANSI SymbolContrastANSI MinEdgeContrastANSI ModulationANSI DefectsANSI DecodabilityANSI DecodeANSI"
         Exec(Db & "_ax", "CREATE TABLE axicon (" & String.Join(", ", axcols.Split(" "c).Select(Function(c) c & " varchar(99)")) & "); CREATE TABLE Reports " & reports & "); " & data)
         Dim csv As New List(Of String) From {axcols.Replace(" ", ";")}
-        For Each r In {"AX-1;10:11:12", "AX-2;10:12:00"}
+        For Each r In {"AX-1;10:11:12;02/20/2024", "AX-2;10:12:00;03/15/2024"}
             Dim v As String() = Enumerable.Repeat("10", 57).ToArray
-            v(0) = r.Split(";"c)(0) & "-DATA" : v(2) = r.Split(";"c)(0) & "-REF" : v(4) = "15.03.2024" : v(5) = r.Split(";"c)(1)
+            v(0) = r.Split(";"c)(0) & "-DATA" : v(2) = r.Split(";"c)(0) & "-REF" : v(4) = r.Split(";"c)(2) : v(5) = r.Split(";"c)(1)
             v(10) = "2024-01-10" : v(15) = "EAN-13" : v(32) = "3.5/06/660"
             csv.Add(String.Join(";", v))
         Next
         IO.File.WriteAllLines(IO.Path.Combine(dir, "axicon.csv"), csv)
 
         ' Axicon 2D: a CSV file a report, 39 quoted fields, into axicon with its ReportID; staging tables empty.
+        ' scan3's name is in reports already, scan4 holds a blank line: both end in error.
         Dim dir2d As String = IO.Path.Combine(AppFixture.WorkDir, "dev2d")
         For Each d In {"process", "reports", "error"}
             IO.Directory.CreateDirectory(IO.Path.Combine(dir2d, d))
         Next
         Dim cols2d As String = "Code Symbology SymbologyExt Date Grade XDim BarGrowth BarGrowthX Ydim BarGrothY Height QRVersion QRError GradeSimple Rmin Rmax Contrast ECmin Modulation Defects Decodability Decode ANU GNU RM unEC CU FPD L1 L2 QZL1 QZL2 CTD AG Format Version Softwareversion Serialnumber Lastcalibration Scanfile"
         Exec(Db & "_ax2", "CREATE TABLE axicon (ReportID int, " & String.Join(", ", cols2d.Split(" "c).Select(Function(c) c & " varchar(99)")) & "); CREATE TABLE Reports " & reports & "); " & data)
-        For Each r In {"1;10:20:00", "2;10:21:00"}
+        For Each r In {"1;10:20:00", "2;10:21:00", "3;10:22:00"}
             Dim v As String() = Enumerable.Repeat("10", 39).ToArray
             v(0) = "AX2-DATA-" & r.Split(";"c)(0) : v(1) = "Data Matrix" : v(3) = "15.03.2024 " & r.Split(";"c)(1) : v(4) = "3.0/08/660"
+            v(14) = "A (4) 12.4%" : v(15) = "80%"
             IO.File.WriteAllLines(IO.Path.Combine(dir2d, "scan" & r.Split(";"c)(0) & ".csv"), {"Code", String.Join(",", v.Select(Function(x) """" & x & """"))})
         Next
+        IO.File.WriteAllText(IO.Path.Combine(dir2d, "reports", "scan3.csv"), "Code")
+        IO.File.WriteAllLines(IO.Path.Combine(dir2d, "scan4.csv"), {"Code", ""})
 
-        ' REA: quoted fields, 233 a line; a single report takes its uuid from field 31.
+        ' REA: 233 fields a line, numbers unquoted; a single report takes its uuid from field 31, a group (two
+        ' lines, then one) its id from field 32; Xdim (field 82) in micrometres.
         Exec(Db & "_rea", "CREATE TABLE Reports " & reports & ", MeasureError int, Uuid varchar(99)); " & data)
         Using bmp As New Bitmap(8, 8)
             bmp.Save(IO.Path.Combine(dir, "thumb.png"), Imaging.ImageFormat.Png)
         End Using
         csv = New List(Of String) From {String.Join(";", Enumerable.Range(0, 233).Select(Function(i) "H" & i))}
-        For Each r In {"1;11:00:00;thumb.png", "2;11:05:00;"}
+        For Each r In {"1;11:00:00;thumb.png;", "2a;11:05:00;;grp-rea-2", "2b;11:05:00;;grp-rea-2", "3;11:10:00;;grp-rea-3"}
             Dim v As String() = Enumerable.Repeat("", 233).ToArray
             Dim p As String() = r.Split(";"c)
             v(0) = "REA VeriCube 2.1" : v(11) = "2024-03-15 " & p(1) : v(13) = "DataMatrix" : v(14) = "REA-DATA-" & p(0)
-            v(29) = "3.0" : v(30) = "B" : v(31) = "uuid-rea-" & p(0) : v(35) = "4" : v(174) = "REA-REF-" & p(0)
+            v(28) = "2.5" : v(29) = "3.0" : v(30) = "B" : v(31) = "uuid-rea-" & p(0) : v(32) = p(3) : v(35) = "4" : v(82) = "330.0" : v(174) = "REA-REF-" & p(0)
             v(100) = If(p(2) = "", "", dir) : v(101) = p(2)
-            csv.Add(String.Join(";", v.Select(Function(x) """" & x & """")))
+            csv.Add(String.Join(";", v.Select(Function(x) If(x <> "" AndAlso x.All(Function(c) Char.IsDigit(c) OrElse c = "."c), x, """" & x & """"))))
         Next
         IO.File.WriteAllLines(IO.Path.Combine(dir, "rea.csv"), csv)
 
@@ -112,7 +118,7 @@ Public Class DeviceTests
             Exec(Db, "INSERT INTO devices (id, name, devicetyp, syncpath, syncfile) VALUES (" & String.Join(",", f.Take(5)) & ")")
             Exec(Db, "INSERT INTO devicedb (id, devid, dbname, dbserver, dbport, dbuser, dbpass, dbms) VALUES (" & f(0) & "," & f(0) & ",'" & Db & "_" & f(5).Trim("'"c) & "','localhost',3306,'dashboard','" & pass & "',0)")
         Next
-        Exec(Db, "INSERT INTO usersettings VALUES (0, 1, 7, 601, '0')")
+        Exec(Db, "INSERT INTO usersettings VALUES (0, 1, 7, 601, '1')")
         AppFixture.Ui(Sub()
                           ModSQL.LoadDevices()
                           frmStartup.CreateDeviceLabels()
@@ -233,17 +239,29 @@ Public Class DeviceTests
         For Each t In {"Reports", "ReportData", "AuditTrail", "CalibrationHistory"}
             Exec(Db, "DELETE FROM " & t & " WHERE DeviceID BETWEEN 600 AND 604")
         Next
-        For Each copied In {2, 0}
+        ' The REA import counts each report once, and reads dot decimals where the culture's decimal is a comma.
+        Exec(Db & "_rea", "DELETE FROM Reports; DELETE FROM ReportData")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal(3, ModREAreports.REARead(602, IO.Path.Combine(AppFixture.WorkDir, "dev6", "rea.csv")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        ' Reports per device; the first sync logs -1 for 604, whose scan3 could not go to reports.
+        Dim reports As New Dictionary(Of String, Integer) From {{"600 ms", 2}, {"601 ax", 2}, {"602 rea", 3}, {"604 ax2", 3}}
+        For Each first In {True, False}
             Dim last As Integer = CInt(Exec(Db, "SELECT COALESCE(MAX(id), 0) FROM dashlog", True))
             Dim logged As String = "logaction = 'Sync' AND id > " & last & " AND msg REGEXP '^Device: 60[0-24] Reports: "
             AppFixture.Click(frmStartup.lblMenu5)
             WaitFor(Function() Not CType(GetType(ModSync).GetProperty("BGWSyncDevices", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), ComponentModel.BackgroundWorker).IsBusy, "sync")
             Assert.Equal(4, Count(Db, "dashlog", logged & "'"))
-            Assert.Equal(4, Count(Db, "dashlog", logged & copied & " '"))
-            For Each d In {"600 ms", "601 ax", "602 rea", "604 ax2"}
+            For Each d In reports.Keys
                 Dim id As String = d.Split(" "c)(0), dev As String = Db & "_" & d.Split(" "c)(1)
-                Assert.Equal(2, Count(dev, "Reports"))
-                Assert.Equal(2, Count(Db, "Reports", "DeviceID = " & id))
+                Dim copied As Integer = If(Not first, 0, If(id = "604", -1, reports(d)))
+                Assert.Equal(1, Count(Db, "dashlog", logged.Replace("60[0-24]", id) & copied & " '"))
+                Assert.Equal(reports(d), Count(dev, "Reports"))
+                Assert.Equal(reports(d), Count(Db, "Reports", "DeviceID = " & id))
                 Assert.True(Count(dev, "ReportData") >= 6, d)
                 Assert.Equal(Count(dev, "ReportData"), Count(Db, "ReportData", "DeviceID = " & id))
             Next
@@ -251,10 +269,28 @@ Public Class DeviceTests
             Assert.Equal(2, Count(Db, "CalibrationHistory", "DeviceID = 600"))
         Next
         Assert.Equal("MS-DATA-2", Exec(Db, "SELECT DecodedText FROM Reports WHERE DeviceID = 600 AND ReportID = 2", True))
+        Assert.Equal("AX-1-DATA", Exec(Db, "SELECT DecodedText FROM Reports WHERE DeviceID = 601 AND ReportID = 1", True))
         Assert.Equal("uuid-rea-1", Exec(Db, "SELECT Uuid FROM Reports WHERE DeviceID = 602 AND ReportID = 1", True))
+        Assert.Equal("3.0 (B)", Exec(Db, "SELECT OverallGrade FROM Reports WHERE DeviceID = 602 AND ReportID = 1", True))
+        Assert.Equal(3, Count(Db, "ReportData", "DeviceID = 602 AND ParameterName = 'Xdim' AND ParameterValue = '" & (0.33).ToString("G3", Globalization.CultureInfo.CurrentUICulture) & " mm'"))
         Assert.Equal(1, Count(Db, "Reports", "DeviceID = 602 AND LENGTH(Thumbnail) > 0"))
         Assert.Equal(#3/15/2024 10:21:00 AM#, Exec(Db, "SELECT LclTime FROM Reports WHERE DeviceID = 604 AND DecodedText = 'AX2-DATA-2'", True))
-        Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(AppFixture.WorkDir, "dev2d", "reports")).Length)
+        Assert.Equal(3, Count(Db, "ReportData", "DeviceID = 604 AND ParameterName = 'GT' AND ParameterValue = '" & (46.2F).ToString("#0.0") & "%'"))
+        Dim dir2d As String = IO.Path.Combine(AppFixture.WorkDir, "dev2d")
+        Assert.Equal(3, IO.Directory.GetFiles(IO.Path.Combine(dir2d, "reports")).Length)
+        Assert.Equal({"scan3.csv", "scan4.csv"}, IO.Directory.GetFiles(IO.Path.Combine(dir2d, "error")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(dir2d, "process")))
+        Assert.Single(ModAxicon.CSVsplit("", ","))
+
+        ' Import errors give -1: a header too short for the layout, a line without a date. A report without
+        ' data copies none.
+        Dim bad As String = IO.Path.Combine(AppFixture.WorkDir, "dev6", "bad.csv")
+        IO.File.WriteAllLines(bad, {"H0;H1", "x"})
+        Assert.Equal(-1, ModREAreports.REARead(602, bad))
+        IO.File.WriteAllLines(bad, {String.Join(";", Enumerable.Range(0, 233).Select(Function(i) "H" & i)), String.Join(";", Enumerable.Range(0, 233).Select(Function(i) If(i = 11, "no date", If(i = 31, "uuid-rea-bad", ""))))})
+        Assert.Equal(-1, ModREAreports.REARead(602, bad))
+        Assert.Equal(3, Count(Db & "_rea", "Reports"))
+        Assert.Equal(0, ModSync.CopyReportData(600, 99))
         Assert.Equal(0, Count(Db, "devices", "id BETWEEN 600 AND 602 AND lastsync IS NULL"))
     End Sub
 
