@@ -739,7 +739,9 @@ Public Class FormProcess
             If tot > 0 Then
                 For Each idxRead As paramidx In pflist
                     If idxRead.Count > 0 Then
-                        e.Graphics.DrawLine(New Pen(myColor.db_lightgray, 1), 20, top + ParamHeigh - 2, PanelErrors.Width - 20, top + ParamHeigh - 2)
+                        Using linepen As New Pen(myColor.db_lightgray, 1)
+                            e.Graphics.DrawLine(linepen, 20, top + ParamHeigh - 2, PanelErrors.Width - 20, top + ParamHeigh - 2)
+                        End Using
                         TextRenderer.DrawText(e.Graphics, ReportParams(idxRead.param).Caption, font1, New Point(25, top), myColor.PanelForeColor, TextFormatFlags.PreserveGraphicsClipping Or TextFormatFlags.PreserveGraphicsTranslateTransform Or TextFormatFlags.Left)
                         TextRenderer.DrawText(e.Graphics, idxRead.Count.ToString, font2, New Rectangle(PanelErrors.Width * 0.66, top, PanelErrors.Width * 0.33 - 100, 25), myColor.PanelForeColor, fmt)
                         TextRenderer.DrawText(e.Graphics, (idxRead.Count / tot).ToString("P1"), font1, New Rectangle(PanelErrors.Width - 100, top, 75, 25), myColor.PanelForeColor, fmt)
@@ -748,7 +750,9 @@ Public Class FormProcess
                 Next
             End If
             top += ParamHeigh
-            e.Graphics.FillRectangle(New SolidBrush(myColor.gray240), 20, top - 2, PanelErrors.Width - 40, 2 * ParamHeigh + 2)
+            Using fillbrush As New SolidBrush(myColor.gray240)
+                e.Graphics.FillRectangle(fillbrush, 20, top - 2, PanelErrors.Width - 40, 2 * ParamHeigh + 2)
+            End Using
             s = ""
             If tot > 0 Then
                 s = (gr(AnsiGrade.NR) / tot).ToString("P1")
@@ -781,8 +785,8 @@ Public Class FormProcess
                 DeviceVerify = 0
                 ProcessDevices.Clear()
             End If
-            GradeReports(ProcessFilter)
             ChartClear()
+            GradeReports(ProcessFilter)
             ' Bars must be set before ChartScale, which reads them.
             ChartSelect()
             ChartScale()

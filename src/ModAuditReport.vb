@@ -187,19 +187,17 @@ Module ModAuditReport
             j = Val3.ToLower.IndexOf("<br>", j + 1)
         End While
         If posBrText.Count > 0 Then
-            If posBrText.Count > 1 Then
-                If posBrText(0) > 0 Then
-                    txt = Val3.Substring(0, posBrText(0) - 1)
-                Else
-                    txt = " "
-                End If
-                For i = 1 To posBrText.Count - 1
-                    txt = txt & Val3.Substring(posBrText(i - 1), posBrText(i) - posBrText(i - 1))
-                    If Val3.Substring(posBrText(i) - 1, 1) <> " " Then
-                        txt = txt & " "
-                    End If
-                Next
+            If posBrText(0) > 0 Then
+                txt = Val3.Substring(0, posBrText(0))
+            Else
+                txt = " "
             End If
+            For i = 1 To posBrText.Count - 1
+                txt = txt & Val3.Substring(posBrText(i - 1), posBrText(i) - posBrText(i - 1))
+                If Val3.Substring(posBrText(i) - 1, 1) <> " " Then
+                    txt = txt & " "
+                End If
+            Next
             txt = txt & Val3.Substring(posBrText(posBrText.Count - 1), Val3.Length - posBrText(posBrText.Count - 1))
         Else
             ' Messages without any "<br>" are printed unchanged.

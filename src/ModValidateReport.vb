@@ -28,6 +28,7 @@ Module ModValidateReport
         Dim pdfimage As XImage = ToXImage(My.Resources.LogoCQMAS_Flat)
         ' The height keeps the logo's aspect ratio at a width of 70 points.
         gfx.DrawImage(pdfimage, BorderLeft, 45.33328, 70, 70 * pdfimage.PixelHeight / pdfimage.PixelWidth)
+        pdfimage.Dispose()
 
         ' Demo
         If bDemo Then gfx.DrawString(My.Resources.DemoText, ModPdf.fontHeaderBold, XBrushes.Black, New XRect(BorderLeft + 75, 43.633282, BorderLeft + 175, 30), XStringFormats.TopLeft)
@@ -38,6 +39,7 @@ Module ModValidateReport
         ' Drawn 3.2 cm wide at 16.9 cm from the left edge. The height uses the pixel ratio read
         ' through pdfimage.
         gfx.DrawImage(pdfimage, 16.9 * 28.3333, 1 * 28.3333, 3.2 * 28.3333, 3.2 * 28.3333 * pdfimage.PixelHeight / pdfimage.PixelWidth)
+        pdfimage.Dispose()
 
         ' ----------- Name -----------
         YPos = 2.5 * 28.3333
@@ -119,10 +121,12 @@ Module ModValidateReport
         PrintChart()
 
         mygfx.DrawRectangle(XBrushes.LightGray, BorderLeft, 12.1 * 28.3333, page.Width.Point - 2 * BorderLeft, 0.7 * 28.3333)
-        mygfx.DrawString(FormData.lblGradesTitle.Text, ModPdf.fontHeader2bold, XBrushes.Black, New XRect(BorderLeft, 12.13 * 28.3333, page.Width.Point - 2 * BorderLeft, 0.7 * 28.3333), XStringFormats.TopCenter)
+        mygfx.DrawString(My.Resources.ProcessTracking, ModPdf.fontHeader2bold, XBrushes.Black, New XRect(BorderLeft, 12.13 * 28.3333, page.Width.Point - 2 * BorderLeft, 0.7 * 28.3333), XStringFormats.TopCenter)
 
         ' The bitmap is stretched to the width between the borders and to 9 cm in height.
-        mygfx.DrawImage(ToXImage(PrintValueChart2), BorderLeft, 14 * 28.3333, page.Width.Point - BorderLeft - BorderLeft, 9 * 28.3333)
+        Using chartbmp As Bitmap = PrintValueChart2(), chartimage As XImage = ToXImage(chartbmp)
+            mygfx.DrawImage(chartimage, BorderLeft, 14 * 28.3333, page.Width.Point - BorderLeft - BorderLeft, 9 * 28.3333)
+        End Using
 
         mygfx.Dispose()
     End Sub
@@ -332,11 +336,11 @@ Module ModValidateReport
         Dim rect As RectangleF
 
         Dim pen1 As New Pen(Color.Gray, 1)
-        pen1.Brush = New SolidBrush(Color.Gray)
+        pen1.Brush = Brushes.Gray
 
         Dim pen2 As New Pen(Color.Gray, 1)
 
-        pen2.Brush = New SolidBrush(Color.LightGray)
+        pen2.Brush = Brushes.LightGray
 
         point = 10 * resizeFactor
         pen6 = 3 * resizeFactor '   3mm
@@ -437,14 +441,20 @@ Module ModValidateReport
                     ' The y position in mm is (4 − value) × 20 + 3. So 4.0 lands on the top grid
                     ' line at 3 mm and 0.0 on the bottom one at 83 mm, the same formula the grid
                     ' loops use.
-                    g.DrawLine(New Pen(New SolidBrush(TextColor), 7), _x + (vr - 1) * _w, (4 - previous_value) * 20 * resizeFactor + 3 * resizeFactor, _x + vr * _w, (4 - value) * 20 * resizeFactor + 3 * resizeFactor)
+                    Using valuepen As New Pen(TextColor, 7)
+                        g.DrawLine(valuepen, _x + (vr - 1) * _w, (4 - previous_value) * 20 * resizeFactor + 3 * resizeFactor, _x + vr * _w, (4 - value) * 20 * resizeFactor + 3 * resizeFactor)
+                    End Using
                     ' Errors are multiplied by 4 to share the grade scale. An error of 1 lands at
                     ' 3 mm, by the 100 % label. An error of 0.5 lands at 43 mm, where the
                     ' right-hand loop prints 50 %.
-                    g.DrawLine(New Pen(New SolidBrush(db_pink), 7), _x + (vr - 1) * _w, (4 - previous_error_value * 4) * 20 * resizeFactor + 3 * resizeFactor, _x + vr * _w, (4 - error_value * 4) * 20 * resizeFactor + 3 * resizeFactor)
+                    Using errorpen As New Pen(db_pink, 7)
+                        g.DrawLine(errorpen, _x + (vr - 1) * _w, (4 - previous_error_value * 4) * 20 * resizeFactor + 3 * resizeFactor, _x + vr * _w, (4 - error_value * 4) * 20 * resizeFactor + 3 * resizeFactor)
+                    End Using
                 Else
-                    g.FillEllipse(New SolidBrush(TextColor), New Rectangle(_x + (vr - 1) * _w - v / 2, (4 - value) * 20 * resizeFactor + 3 * resizeFactor - v / 2, v, v))
-                    g.FillEllipse(New SolidBrush(db_red), New Rectangle(_x + (vr - 1) * _w - v / 2, (4 - error_value * 4) * 20 * resizeFactor + 3 * resizeFactor - v / 2, v, v))
+                    Using valuebrush As New SolidBrush(TextColor), errorbrush As New SolidBrush(db_red)
+                        g.FillEllipse(valuebrush, New Rectangle(_x + (vr - 1) * _w - v / 2, (4 - value) * 20 * resizeFactor + 3 * resizeFactor - v / 2, v, v))
+                        g.FillEllipse(errorbrush, New Rectangle(_x + (vr - 1) * _w - v / 2, (4 - error_value * 4) * 20 * resizeFactor + 3 * resizeFactor - v / 2, v, v))
+                    End Using
 
 
                 End If
@@ -452,6 +462,12 @@ Module ModValidateReport
                 previous_error_value = error_value
             Next
         End If
+        g.Dispose()
+        mysf.Dispose()
+        myFont.Dispose()
+        myLegendFont.Dispose()
+        pen1.Dispose()
+        pen2.Dispose()
         Return (mybmp)
     End Function
     ''' <summary>

@@ -270,6 +270,20 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub AuditPdfKeepsTheTextAroundLineBreakMarkers()
+        ModSync.SyncDevice(600)
+        SelectDevice(600)
+        Exec(Db, "INSERT INTO AuditTrail (DeviceID, LclTime, GmtTime, OperatorID, Message) VALUES (600, '2024-03-14 08:10:00', '2024-03-14 07:10:00', 'op3', 'Head one<br>tail one'), (600, '2024-03-14 08:20:00', '2024-03-14 07:20:00', 'op3', 'Lamp ON<br>B<br>C')")
+        Try
+            Dim text As String = MenuPdf(frmStartup.lblMenu1, "Audit")
+            Assert.Contains("Head one<br>tail one", text)
+            Assert.Contains("Lamp ON<br>B <br>C", text)
+        Finally
+            Exec(Db, "DELETE FROM AuditTrail WHERE DeviceID = 600 AND OperatorID = 'op3'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CalibrationPdfListsTheDevicesHistoryOfThePeriod()
         ModSync.SyncDevice(600)
         SelectDevice(600)

@@ -93,6 +93,7 @@ Public Class ProcessTests
         Assert.Equal({"2", "1", "0", "1", "1", "1", "1"}, {p.GradePanelA, p.GradePanelB, p.GradePanelC, p.GradePanelD, p.GradePanelF, p.GradePanelNR, p.GradePanelMF}.Select(Function(g) g.lblCount.Text).ToArray)
         Assert.Equal((0.4).ToString("P1"), p.GradePanelA.lblPercent.Text)
         Assert.Equal("5", p.lblVerifyCount.Text)
+        Assert.Equal(7, p.MeasureCount)
         Assert.Equal((2.28).ToString("#0.0"), p.lblVerifyQuality.Text)
 
         AppFixture.Click(p.GradePanelC)
@@ -170,6 +171,9 @@ Public Class ProcessTests
         Assert.Contains("T5 Validator", pdftext)
         Assert.Contains(Global.dashboard.My.Resources.Resources.page & " 1/2", pdftext)
         Assert.Contains(Global.dashboard.My.Resources.Resources.page & " 2/2", pdftext)
+        Dim validatepage As String = pdftext.Split(ChrW(12))(1)
+        Assert.Matches(System.Text.RegularExpressions.Regex.Escape(p.lblValidateMeasure1.Text) & "\s+" & System.Text.RegularExpressions.Regex.Escape(p.lblValidateMeasure1Val.Text), validatepage)
+        Assert.Contains(Global.dashboard.My.Resources.Resources.ProcessTracking, validatepage)
         SetViews(True, False)
     End Sub
 
