@@ -78,6 +78,7 @@ Module ModAuditReport
         Dim img As XImage = ToXImage(My.Resources.LogoCQMAS_Flat)
         gfx.DrawImage(img, BorderLeft, 45.33328,
                       70, 70 * img.PixelHeight / img.PixelWidth)
+        img.Dispose()
 
         If bDemo = True Then
             gfx.DrawString(My.Resources.DemoText, fontHeaderBold, XBrushes.Black, New XRect(BorderLeft + 75, 43.633282, BorderLeft + 175, 30), XStringFormats.TopLeft)
@@ -87,6 +88,7 @@ Module ModAuditReport
         Dim logo As System.Drawing.Image = AppLogoPrint
         img = ToXImage(logo)
         gfx.DrawImage(img, page.Width.Point - 90.66656 - BorderRight, 28.3333, 90.66656, 90.66656 * img.PixelHeight / img.PixelWidth)
+        img.Dispose()
 
         YPos = 42.49995
         Dim txt As String = My.Resources.AuditReport
