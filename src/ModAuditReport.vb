@@ -78,6 +78,7 @@ Module ModAuditReport
         Dim img As XImage = ToXImage(My.Resources.LogoCQMAS_Flat)
         gfx.DrawImage(img, BorderLeft, 45.33328,
                       70, 70 * img.PixelHeight / img.PixelWidth)
+        img.Dispose()
 
         If bDemo = True Then
             gfx.DrawString(My.Resources.DemoText, fontHeaderBold, XBrushes.Black, New XRect(BorderLeft + 75, 43.633282, BorderLeft + 175, 30), XStringFormats.TopLeft)
@@ -87,6 +88,7 @@ Module ModAuditReport
         Dim logo As System.Drawing.Image = AppLogoPrint
         img = ToXImage(logo)
         gfx.DrawImage(img, page.Width.Point - 90.66656 - BorderRight, 28.3333, 90.66656, 90.66656 * img.PixelHeight / img.PixelWidth)
+        img.Dispose()
 
         YPos = 42.49995
         Dim txt As String = My.Resources.AuditReport
@@ -187,19 +189,17 @@ Module ModAuditReport
             j = Val3.ToLower.IndexOf("<br>", j + 1)
         End While
         If posBrText.Count > 0 Then
-            If posBrText.Count > 1 Then
-                If posBrText(0) > 0 Then
-                    txt = Val3.Substring(0, posBrText(0) - 1)
-                Else
-                    txt = " "
-                End If
-                For i = 1 To posBrText.Count - 1
-                    txt = txt & Val3.Substring(posBrText(i - 1), posBrText(i) - posBrText(i - 1))
-                    If Val3.Substring(posBrText(i) - 1, 1) <> " " Then
-                        txt = txt & " "
-                    End If
-                Next
+            If posBrText(0) > 0 Then
+                txt = Val3.Substring(0, posBrText(0))
+            Else
+                txt = " "
             End If
+            For i = 1 To posBrText.Count - 1
+                txt = txt & Val3.Substring(posBrText(i - 1), posBrText(i) - posBrText(i - 1))
+                If Val3.Substring(posBrText(i) - 1, 1) <> " " Then
+                    txt = txt & " "
+                End If
+            Next
             txt = txt & Val3.Substring(posBrText(posBrText.Count - 1), Val3.Length - posBrText(posBrText.Count - 1))
         Else
             ' Messages without any "<br>" are printed unchanged.
