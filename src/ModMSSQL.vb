@@ -113,11 +113,11 @@ Module ModMSSQL
                 ' tablename must be unqualified because the dbo schema is prefixed, e.g. "Sales"
                 ' becomes "dbo.Sales".
                 bulkCopy.DestinationTableName = "dbo." & tablename
-                ' Errors from WriteToServer are swallowed here, so a return of 0 only means the
-                ' connection opened.
+                ' Errors from WriteToServer are passed on to the outer handler, which returns -1.
                 Try
                     bulkCopy.WriteToServer(dt)
                 Catch ex As Exception
+                    Throw
                 End Try
             End Using
             msSQLBulkCopy = 0
@@ -206,6 +206,7 @@ Module ModMSSQL
             Return dT
         Catch ex As SqlException
             MessageBox.Show(ex.Message)
+            oconn.Close()
             Return Nothing
         End Try
     End Function

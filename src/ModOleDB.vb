@@ -99,6 +99,7 @@ Module ModOleDB
             Return dT
         Catch ex As OleDbException
             MessageBox.Show(ex.Message)
+            oconn.Close()
             Return Nothing
         End Try
     End Function
@@ -142,7 +143,7 @@ Module ModOleDB
             ms.Open()
             ms.Close()
             Return True
-        Catch ex As OleDbException
+        Catch ex As Exception
 
             Return False
         End Try

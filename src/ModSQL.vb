@@ -1431,7 +1431,8 @@ Module ModSQL
                          " And paramid = " & DevId.ToString &
                          " And paramvalue = '" & BoolStr(True) & "'")
         If chkdt.Rows.Count > 0 Then
-            Return dtusers.Select("Id='" & chkdt.Rows(0).Item("userid").ToString.Trim & "'")(0).Item("Login")
+            Dim users As DataRow() = dtusers.Select("Id='" & chkdt.Rows(0).Item("userid").ToString.Trim & "'")
+            Return If(users.Length > 0, users(0).Item("Login"), "")
         Else
             Return ""
         End If
@@ -1953,7 +1954,7 @@ Module ModSQL
                 strval = Drow("ParameterValue").ToString.Trim
                 If strval.Substring(strval.Length - 1, 1) = Chr(&H22) Then
                     strval = strval.Substring(0, strval.Length - 1)
-                    strval = (CDbl(strval) * 25.4).ToString("0.000") & "mm"
+                    strval = (Double.Parse(strval, System.Globalization.CultureInfo.InvariantCulture) * 25.4).ToString("0.000") & "mm"
                     Drow("ParameterValue") = strval
                 End If
             End If
@@ -2286,7 +2287,7 @@ Module ModSQL
         For Each Row As Object In dtReports.DefaultView
             strline = ""
             For i = 0 To dtReports.Columns.Count - 1
-                strline = strline + Chr(&H22) + Row(i).ToString + Chr(&H22) + ";"
+                strline = strline + Chr(&H22) + Row(i).ToString.Replace(Chr(&H22), Chr(&H22) & Chr(&H22)) + Chr(&H22) + ";"
             Next
             strval.AppendLine(strline)
         Next

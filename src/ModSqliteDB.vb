@@ -2,7 +2,7 @@ Imports System.Data.SQLite
 
 Module ModSqliteDB
 
-    Public SqliteConnStr = "C:\Program Files\V275\data\JobRepository\clientjob_12345678\logs\ClientJob_12345678_RunLog_Run5.db"
+    Public SqliteConnStr = "Data Source=C:\Program Files\V275\data\JobRepository\clientjob_12345678\logs\ClientJob_12345678_RunLog_Run5.db"
 
     ''' <summary>
     ''' Returns the connection unopened, so the caller must open and close it. An empty argument
@@ -102,6 +102,7 @@ Module ModSqliteDB
             ' This is the only helper that shows the error to the user. Callers must check for
             ' Nothing.
             MessageBox.Show(ex.Message)
+            c.Close()
             t = Nothing
         End Try
         Return t

@@ -287,7 +287,9 @@ Module modGlobal
                 AppLogoPrint = My.Resources.dashboard_logo
             End If
         Catch ex As Exception
-
+            MessageBox.Show("Kann Logo nicht laden: " & ex.Message, "Logo", MessageBoxButtons.OK)
+            If AppLogo Is Nothing Then AppLogo = My.Resources.dashboard_logo_white
+            If AppLogoPrint Is Nothing Then AppLogoPrint = My.Resources.dashboard_logo
         End Try
 
 
@@ -301,107 +303,104 @@ Module modGlobal
 
         group = "Application"
         key = "Language"
-        If IniRead(group, key, IniFile, strLang) Then
+        If Not IniRead(group, key, IniFile, strLang) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        group = "Application"
+        key = "Culture"
+        If Not IniRead(group, key, IniFile, strCulture) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        group = "Application"
+        key = "PageSize"
+        If Not IniRead(group, key, IniFile, strPagesize) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        group = "Database"
+        key = "DBTyp"
+        IniRead(group, key, IniFile, strDBTyp)
+        If strDBTyp <> "0" And strDBTyp <> "1" Then
+            strDBTyp = "0"
+        End If
+        group = "Database"
+        key = "Server"
+        IniRead(group, key, IniFile, strServer)
+        group = "Database"
+        key = "Port"
+        IniRead(group, key, IniFile, strPort)
+        group = "Database"
+        key = "User"
+        IniRead(group, key, IniFile, strUser)
+        group = "Database"
+        key = "Password"
+        IniRead(group, key, IniFile, strPWCipher)
+        group = "Database"
+        key = "Database"
+        IniRead(group, key, IniFile, strDB)
+
+        group = "Application"
+        key = "Login"
+        IniRead(group, key, IniFile, strLogin)
+
+        group = "Application"
+        key = "Reports"
+        IniRead(group, key, IniFile, strReportPath)
+        If strReportPath.Length = 0 Then
             group = "Application"
-            key = "Culture"
-            If IniRead(group, key, IniFile, strCulture) Then
+            key = "Reports"
+            value = "C:\CQmas\Berichte"
+            strReportPath = value
+            INI_Write(group, key, value, IniFile)
+        End If
+        group = "Application"
+        key = "Exports"
+        IniRead(group, key, IniFile, strExportPath)
+        If strExportPath.Length = 0 Then
+            strExportPath = strReportPath
+            group = "Application"
+            key = "Exports"
+            INI_Write(group, key, strExportPath, IniFile)
+        End If
+        group = "Application"
+        key = "ExportName"
+        IniRead(group, key, IniFile, strExportName)
+        If strExportName.Length = 0 Then
+            strExportName = "Autoexport"
+            group = "Application"
+            key = "ExportName"
+            INI_Write(group, key, strExportName, IniFile)
+        End If
+        group = "Application"
+        key = "Templates"
+        IniRead(group, key, IniFile, strTemplatePath)
+        If strTemplatePath.Length = 0 Then
+            strTemplatePath = strReportPath
+            group = "Application"
+            key = "Templates"
+            INI_Write(group, key, strTemplatePath, IniFile)
+        End If
+        group = "Application"
+        key = "Products"
+        IniRead(group, key, IniFile, strProductPath)
+        If strProductPath.Length = 0 Then
+            strProductPath = strReportPath
+            group = "Application"
+            key = "Products"
+            INI_Write(group, key, strProductPath, IniFile)
+        End If
+
+        group = "Application"
+        key = "Idle"
+        If IniRead(group, key, IniFile, IdleTimeout) = True Then
+            group = "Application"
+            key = "Synchronize"
+            If IniRead(group, key, IniFile, SyncTimeout) = True Then
                 group = "Application"
-                key = "PageSize"
-                If IniRead(group, key, IniFile, strPagesize) Then
-                    group = "Database"
-                    key = "DBTyp"
-                    IniRead(group, key, IniFile, strDBTyp)
-                    If strDBTyp <> "0" And strDBTyp <> "1" Then
-                        strDBTyp = "0"
-                    End If
-                    group = "Database"
-                    key = "Server"
-                    IniRead(group, key, IniFile, strServer)
-                    group = "Database"
-                    key = "Port"
-                    IniRead(group, key, IniFile, strPort)
-                    group = "Database"
-                    key = "User"
-                    IniRead(group, key, IniFile, strUser)
-                    group = "Database"
-                    key = "Password"
-                    IniRead(group, key, IniFile, strPWCipher)
-                    group = "Database"
-                    key = "Database"
-                    IniRead(group, key, IniFile, strDB)
-
+                key = "Connection"
+                If IniRead(group, key, IniFile, ConnTimeout) = True Then
                     group = "Application"
-                    key = "Login"
-                    IniRead(group, key, IniFile, strLogin)
-
-                    group = "Application"
-                    key = "Reports"
-                    IniRead(group, key, IniFile, strReportPath)
-                    If strReportPath.Length = 0 Then
+                    key = "Process"
+                    If IniRead(group, key, IniFile, ProcessTimeout) = True Then
                         group = "Application"
-                        key = "Reports"
-                        value = "C:\CQmas\Berichte"
-                        strReportPath = value
-                        INI_Write(group, key, value, IniFile)
-                    End If
-                    group = "Application"
-                    key = "Exports"
-                    IniRead(group, key, IniFile, strExportPath)
-                    If strExportPath.Length = 0 Then
-                        strExportPath = strReportPath
-                        group = "Application"
-                        key = "Exports"
-                        INI_Write(group, key, strExportPath, IniFile)
-                    End If
-                    group = "Application"
-                    key = "ExportName"
-                    IniRead(group, key, IniFile, strExportName)
-                    If strExportName.Length = 0 Then
-                        strExportName = "Autoexport"
-                        group = "Application"
-                        key = "ExportName"
-                        INI_Write(group, key, strExportName, IniFile)
-                    End If
-                    group = "Application"
-                    key = "Templates"
-                    IniRead(group, key, IniFile, strTemplatePath)
-                    If strTemplatePath.Length = 0 Then
-                        strTemplatePath = strReportPath
-                        group = "Application"
-                        key = "Templates"
-                        INI_Write(group, key, strTemplatePath, IniFile)
-                    End If
-                    group = "Application"
-                    key = "Products"
-                    IniRead(group, key, IniFile, strProductPath)
-                    If strProductPath.Length = 0 Then
-                        strProductPath = strReportPath
-                        group = "Application"
-                        key = "Products"
-                        INI_Write(group, key, strProductPath, IniFile)
-                    End If
-
-                    group = "Application"
-                    key = "Idle"
-                    If IniRead(group, key, IniFile, IdleTimeout) = True Then
-                        group = "Application"
-                        key = "Synchronize"
-                        If IniRead(group, key, IniFile, SyncTimeout) = True Then
+                        key = "Reportstime"
+                        If IniRead(group, key, IniFile, ReportsTimeout) = True Then
                             group = "Application"
-                            key = "Connection"
-                            If IniRead(group, key, IniFile, ConnTimeout) = True Then
-                                group = "Application"
-                                key = "Process"
-                                If IniRead(group, key, IniFile, ProcessTimeout) = True Then
-                                    group = "Application"
-                                    key = "Reportstime"
-                                    If IniRead(group, key, IniFile, ReportsTimeout) = True Then
-                                        group = "Application"
-                                        key = "AnsiGrade"
-                                        IniRead(group, key, IniFile, OverallAnsi)
-                                    End If
-                                End If
-                            End If
+                            key = "AnsiGrade"
+                            IniRead(group, key, IniFile, OverallAnsi)
                         End If
                     End If
                 End If
