@@ -191,6 +191,20 @@ Public Class AnalysisTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ExportDoublesTheQuotesOfAReference()
+        SQLExec("INSERT INTO Reports (DeviceID, ReportID, LclTime, Reference, OverallGrade, DecodedText) VALUES (400, 3, '2011-05-06 10:00:00', 'T4-""Zoll""', '3.6/10/660', '4006381333955')")
+        SQLExec("INSERT INTO ReportData (DeviceID, ReportID, ParameterName, ParameterValue, Category, Sequence) VALUES (400,3,'Contrast','3.7/80%',0,1)")
+        Choose({Contrast}, "A B C D F")
+        Search()
+        Dim folder As String = IO.Path.GetFullPath(strReportPath)
+        Dim before As Date = Now.AddSeconds(-1)
+        AppFixture.Click(f.btnExport)
+        Dim csv As IO.FileInfo = New IO.DirectoryInfo(folder).GetFiles("Analysis_*.csv").OrderBy(Function(x) x.LastWriteTime).Last
+        Assert.True(csv.LastWriteTime >= before, "written")
+        Assert.Contains(";""T4-""""Zoll"""""";", IO.File.ReadAllText(csv.FullName))
+    End Sub
+
     Private Shared Function IndexOf(bytes As Byte(), part As Byte()) As Integer
         For i As Integer = 0 To bytes.Length - part.Length
             If bytes.Skip(i).Take(part.Length).SequenceEqual(part) Then Return i

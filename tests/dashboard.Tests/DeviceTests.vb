@@ -197,6 +197,38 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub SynchroOfADeletedUserShowsNoName()
+        Exec(Db, "DELETE FROM users WHERE Id = 918; DELETE FROM usersettings WHERE paramid = 698")
+        Exec(Db, "INSERT INTO users (Id, Login, Active) VALUES (918, 'h18gone', 0); INSERT INTO usersettings (userid, sectionid, sectiontyp, paramid, paramvalue) VALUES (918, 1, 5, 698, '1')")
+        Try
+            Dim name As String = Nothing
+            AppFixture.Ui(Sub() name = ModSQL.GetSynchroName(698))
+            Assert.Equal("", name)
+        Finally
+            Exec(Db, "DELETE FROM users WHERE Id = 918; DELETE FROM usersettings WHERE paramid = 698")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SqliteTableClosesTheFileWhenTheQueryFails()
+        Dim opened As New List(Of System.Data.SQLite.SQLiteConnection)
+        Dim watch As System.Data.SQLite.SQLiteConnectionEventHandler =
+            Sub(sender, e)
+                If e.EventType = System.Data.SQLite.SQLiteConnectionEventType.Opened Then opened.Add(sender)
+            End Sub
+        Dim t As DataTable = New DataTable
+        AddHandler System.Data.SQLite.SQLiteConnection.Changed, watch
+        Try
+            AppFixture.Ui(Sub() t = ModSqliteDB.SqliteTable("SELECT * FROM NoSuchTable", "Data Source=" & IO.Path.Combine(AppFixture.WorkDir, "runlog.db")))
+        Finally
+            RemoveHandler System.Data.SQLite.SQLiteConnection.Changed, watch
+        End Try
+        Assert.Null(t)
+        Assert.Single(opened)
+        Assert.Equal(ConnectionState.Closed, opened(0).State)
+    End Sub
+
+    <Fact>
     Public Sub ScanReadsTheMicroscanAndColoursAStoppedDatabaseOffline()
         AppFixture.Click(frmStartup.LblBtn4)
         Scan({1, 1, 1, 1})

@@ -23,6 +23,13 @@ Public Class HelperTests
     End Sub
 
     <Fact>
+    Public Sub SqliteDefaultConnectionNamesTheRunLog()
+        Dim c As System.Data.SQLite.SQLiteConnection = ModSqliteDB.SqliteConn()
+        Assert.NotNull(c)
+        Assert.EndsWith("\ClientJob_12345678_RunLog_Run5.db", New System.Data.SQLite.SQLiteConnectionStringBuilder(c.ConnectionString).DataSource)
+    End Sub
+
+    <Fact>
     Public Sub CipherRoundTrip()
         Dim c As String = encodeCipher("geheim", "<CIPHER_KEY>")
         Assert.NotEqual("geheim", c)

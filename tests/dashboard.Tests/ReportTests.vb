@@ -201,6 +201,23 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub BarHeightInInchesIsShownInMillimetresUnderAGermanCulture()
+        Exec("INSERT INTO ReportData (DeviceID, ReportID, ParameterName, ParameterValue, Category, Sequence) VALUES (301, 2, 'Bar height', '0.500""', 2, 9)")
+        Dim value As String = Nothing
+        AppFixture.Ui(Sub()
+                          Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                          Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                          Try
+                              ModSQL.LoadReportData(301, 2)
+                              value = dtReportdata.Select("ParameterName = 'Bar height'")(0)("ParameterValue")
+                          Finally
+                              Threading.Thread.CurrentThread.CurrentCulture = culture
+                          End Try
+                      End Sub)
+        Assert.Equal("12,700mm", value)
+    End Sub
+
+    <Fact>
     Public Sub PrintWritesThePdfOfTheSelectedReport()
         Exec("INSERT INTO Comments (DeviceID, ReportID, CommentText) VALUES (301, 1, '{\\rtf1 Checked by QA\\par}')")
         Search()

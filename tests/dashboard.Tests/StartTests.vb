@@ -22,6 +22,29 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub IniWithoutPageSizeStillGivesDatabaseAndPaths()
+        Dim own As String = IniFile
+        Dim file As String = IO.Path.Combine(AppFixture.WorkDir, "nopagesize.ini")
+        IO.File.WriteAllLines(file, IO.File.ReadAllLines(own).Where(Function(l) Not l.StartsWith("PageSize=")))
+        Dim read As Reflection.MethodInfo = GetType(FormMain).Assembly.GetType("dashboard.modGlobal").GetMethod("InifileRead", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        AppFixture.Dialogs.Clear()
+        Try
+            IniFile = file
+            strServer = Nothing
+            strDB = Nothing
+            strReportPath = Nothing
+            AppFixture.Ui(Sub() read.Invoke(Nothing, Nothing))
+            Assert.Equal("localhost", strServer)
+            Assert.Equal(AppFixture.DbName, strDB)
+            Assert.Equal("reports", strReportPath)
+            Assert.Contains(AppFixture.Dialogs, Function(d) d.Contains("INI-Datei"))
+        Finally
+            IniFile = own
+            AppFixture.Ui(Sub() read.Invoke(Nothing, Nothing))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HeaderButtonsSwitchTheView()
         Dim f As FormMain = frmStartup
         Dim cases As New List(Of Tuple(Of Label, MainFormView, Form)) From {
