@@ -154,6 +154,7 @@ Module ModMySQL
             Return dT
         Catch ex As MySqlException
             MessageBox.Show(ex.Message)
+            oconn.Close()
             Return Nothing
         End Try
     End Function

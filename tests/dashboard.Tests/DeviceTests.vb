@@ -229,6 +229,18 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub FailedTableQueriesGiveTheirConnectionBack()
+        Dim sessions As Func(Of Integer) = Function() CInt(Exec(Db, "SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB = '" & Db & "'", True))
+        Dim before As Integer = sessions()
+        For i As Integer = 1 To 4
+            Dim t As DataTable = New DataTable
+            AppFixture.Ui(Sub() t = ModSQL.SQLTable("SELECT * FROM NoSuchTable"))
+            Assert.Null(t)
+        Next
+        Assert.InRange(sessions() - before, -4, 1)
+    End Sub
+
+    <Fact>
     Public Sub ScanReadsTheMicroscanAndColoursAStoppedDatabaseOffline()
         AppFixture.Click(frmStartup.LblBtn4)
         Scan({1, 1, 1, 1})

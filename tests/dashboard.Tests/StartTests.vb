@@ -25,7 +25,7 @@ Public Class StartTests
     Public Sub IniWithoutPageSizeStillGivesDatabaseAndPaths()
         Dim own As String = IniFile
         Dim file As String = IO.Path.Combine(AppFixture.WorkDir, "nopagesize.ini")
-        IO.File.WriteAllLines(file, IO.File.ReadAllLines(own).Where(Function(l) Not l.StartsWith("PageSize=")))
+        IO.File.WriteAllLines(file, IO.File.ReadAllLines(own).Where(Function(l) Not l.Trim.StartsWith("PageSize", StringComparison.OrdinalIgnoreCase)))
         Dim read As Reflection.MethodInfo = GetType(FormMain).Assembly.GetType("dashboard.modGlobal").GetMethod("InifileRead", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         AppFixture.Dialogs.Clear()
         Try
