@@ -303,13 +303,13 @@ Module modGlobal
 
         group = "Application"
         key = "Language"
-        If Not IniRead(group, key, IniFile, strLang) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        IniRead(group, key, IniFile, strLang)
         group = "Application"
         key = "Culture"
-        If Not IniRead(group, key, IniFile, strCulture) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        IniRead(group, key, IniFile, strCulture)
         group = "Application"
         key = "PageSize"
-        If Not IniRead(group, key, IniFile, strPagesize) Then MessageBox.Show("INI-Eintrag fehlt: [" & group & "] " & key, "INI-Datei", MessageBoxButtons.OK)
+        IniRead(group, key, IniFile, strPagesize)
         group = "Database"
         key = "DBTyp"
         IniRead(group, key, IniFile, strDBTyp)

@@ -27,7 +27,6 @@ Public Class StartTests
         Dim file As String = IO.Path.Combine(AppFixture.WorkDir, "nopagesize.ini")
         IO.File.WriteAllLines(file, IO.File.ReadAllLines(own).Where(Function(l) Not l.Trim.StartsWith("PageSize", StringComparison.OrdinalIgnoreCase)))
         Dim read As Reflection.MethodInfo = GetType(FormMain).Assembly.GetType("dashboard.modGlobal").GetMethod("InifileRead", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        AppFixture.Dialogs.Clear()
         Try
             IniFile = file
             strServer = Nothing
@@ -37,7 +36,6 @@ Public Class StartTests
             Assert.Equal("localhost", strServer)
             Assert.Equal(AppFixture.DbName, strDB)
             Assert.Equal("reports", strReportPath)
-            Assert.Contains(AppFixture.Dialogs, Function(d) d.Contains("INI-Datei"))
         Finally
             IniFile = own
             AppFixture.Ui(Sub() read.Invoke(Nothing, Nothing))
