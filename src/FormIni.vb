@@ -106,8 +106,10 @@ Public Class FormIni
         lblError.Text = ""
 
         ' Filling the textboxes raises TextChanged, which enables Save. Save is disabled after
-        ' loading so it only lights up for real edits.
+        ' loading so it only lights up for real edits. Validated brings the combo in line with
+        ' the type just loaded.
         GetIniData()
+        tbDbTyp_Validated(Nothing, EventArgs.Empty)
         btnSave.Enabled = False
 
     End Sub
@@ -182,9 +184,9 @@ Public Class FormIni
     ' Validate DbTyp textbox: only values offered in the combo
     Private Sub tbDbTyp_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles tbDbTyp.Validating
         Try
-            ' Input that is not numeric throws and lands in the Catch. Numbers are parsed with the
-            ' current culture, then rounded by CInt; for example "0.6" becomes 1 and passes.
-            Dim lg As Integer = CInt(Convert.ToDouble(tbDbTyp.Text))
+            ' Input that is not a whole number of digits only throws and lands in the Catch; for
+            ' example "0.6" or "0,6" does not pass.
+            Dim lg As Integer = Integer.Parse(tbDbTyp.Text, Globalization.NumberStyles.None)
             If lg <> 0 And lg <> 1 Then
                 ' Undo restores the text from before the last edit. e.Cancel keeps the focus in
                 ' the textbox.
@@ -198,7 +200,8 @@ Public Class FormIni
 
     End Sub
     ''' <summary>
-    ''' This only runs when Validating did not cancel, so tbDbTyp.Text parses as a number here.
+    ''' This runs when Validating did not cancel, and on Load with the text from the INI, which
+    ''' may be no number; the id is compared as text so that such text matches no row.
     ''' </summary>
     Private Sub tbDbTyp_Validated(sender As Object, e As EventArgs) Handles tbDbTyp.Validated
 
@@ -206,7 +209,7 @@ Public Class FormIni
         Dim rows As Integer
         Dim tb As DataTable = cbDbTypSelect.DataSource
 
-        Selrows = tb.Select("id=" & tbDbTyp.Text)
+        Selrows = tb.Select("Convert(id, 'System.String') = '" & tbDbTyp.Text.Replace("'", "''") & "'")
         rows = Selrows.Count
         ' If no single row matches, the combo selection is cleared instead of showing a wrong
         ' type.

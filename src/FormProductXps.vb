@@ -3,6 +3,7 @@ Imports System.IO
 Public Class FormProductXps
 
     Dim xpsid As Integer
+    Dim loadResult As DialogResult = DialogResult.None
 
     Sub New(id As Integer)
 
@@ -42,8 +43,8 @@ Public Class FormProductXps
             End If
 
         Catch ex As Exception
-            ' A failed lookup closes the dialog with Abort before it is shown.
-            DialogResult = DialogResult.Abort
+            ' A failed lookup closes the dialog with Abort when it is shown (set again in Load).
+            loadResult = DialogResult.Abort
             Exit Sub
         End Try
 
@@ -74,6 +75,9 @@ Public Class FormProductXps
         ' only a later edit enables it.
         btnSave.Enabled = False
 
+        ' ShowDialog resets DialogResult, so the result of the lookup in New is set here again.
+        If loadResult <> DialogResult.None Then DialogResult = loadResult
+
     End Sub
 
     Public Sub GetXpsData()
@@ -100,7 +104,7 @@ Public Class FormProductXps
             RichTextBox1.ZoomFactor = 0.5
         Else
             ' The entry must match exactly one row; otherwise the dialog returns Cancel.
-            DialogResult = DialogResult.Cancel
+            loadResult = DialogResult.Cancel
         End If
 
     End Sub

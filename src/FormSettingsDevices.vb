@@ -14,7 +14,7 @@ Public Class FormSettingsDevices
         Dim drr() As DataRow = dtDevices.Select(strSQL)
 
         ' With no exact match (an unparsable id becomes 0), the form returns before anything is
-        ' filled and MyRow stays Nothing. Callers must check for Abort before showing it.
+        ' filled and MyRow stays Nothing. ShowDialog resets DialogResult, so Load sets Abort again.
         If drr.Length <> 1 Then
             DialogResult = Windows.Forms.DialogResult.Abort
             Return
@@ -89,6 +89,7 @@ Public Class FormSettingsDevices
         ' Filling the fields in the constructor raises TextChanged and the combo handlers, which
         ' all enable Save. Disabling it here means only edits made after the form loads enable it.
         btnSave.Enabled = False
+        If MyRow Is Nothing Then DialogResult = Windows.Forms.DialogResult.Abort
     End Sub
 
     Public Sub GetDevicedata()
@@ -109,7 +110,7 @@ Public Class FormSettingsDevices
         tbPort.Text = CheckDBNull(MyRow("dbport"))
         tbDB.Text = CheckDBNull(MyRow("dbname"))
         tbUser.Text = CheckDBNull(MyRow("dbuser"))
-        tbPass.Text = CheckDBNull(decodeCipher(MyRow("dbpass")))
+        tbPass.Text = decodeCipher(CheckDBNull(MyRow("dbpass")))
         lblSynchroCheck.Text = ""
         lblExportCheck.Text = ""
         ' Key 5 marks the sync user, 4 the export flag and 6 the export name. If several users
@@ -133,7 +134,7 @@ Public Class FormSettingsDevices
                 End If
             End If
         Next
-        ' Setting these fires the combo handlers, which write the same values back into MyRow.
+        ' Setting these fires the combo handlers, which bring tbServerTyp and tbTyp in line.
         If Not IsDBNull(MyRow("dbms")) Then cbServerTyp.SelectedValue = MyRow("dbms")
         If Not IsDBNull(MyRow("devid")) Then cbDeviceSelect.SelectedValue = MyRow("devid")
     End Sub
@@ -249,8 +250,8 @@ Public Class FormSettingsDevices
     End Sub
 
     Private Sub cbtypfill()
-        ' The handler is detached while the list is rebuilt. In the DataRow constructor MyRow is
-        ' not set yet, and the handler writes to it.
+        ' The handler is detached while the list is rebuilt, so filling the list does not write
+        ' tbServerTyp.
         RemoveHandler cbServerTyp.SelectedIndexChanged, AddressOf cbServerTyp_SelectedIndexChanged
         cbServerTyp.DataSource = Nothing
         Dim dt As New DataTable
@@ -280,8 +281,7 @@ Public Class FormSettingsDevices
     Private Sub cbServerTyp_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbServerTyp.SelectedIndexChanged
         Dim myCB As ComboBox = sender
         If myCB.SelectedIndex >= 0 Then
-            ' The row is changed at once, not only on save, so a later Abort does not undo it.
-            MyRow("dbms") = myCB.SelectedValue
+            ' The row is changed only on save (SaveDeviceData), so Cancel leaves it as it was.
             tbServerTyp.Text = myCB.SelectedValue.ToString
             btnSave.Enabled = True
         End If
@@ -289,7 +289,7 @@ Public Class FormSettingsDevices
 
 
     Private Sub cbSyncFormatfill()
-        RemoveHandler cbSyncFormat.SelectedIndexChanged, AddressOf cbServerTyp_SelectedIndexChanged
+        RemoveHandler cbSyncFormat.SelectedIndexChanged, AddressOf cbSyncFormat_SelectedIndexChanged
         cbSyncFormat.DataSource = Nothing
         cbSyncFormat.DataSource = dtDateFormat
         cbSyncFormat.ValueMember = "id"
@@ -320,8 +320,7 @@ Public Class FormSettingsDevices
     Private Sub cbDeviceSelect_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbDeviceSelect.SelectedIndexChanged
         Dim myCB As ComboBox = sender
         If myCB.SelectedIndex >= 0 Then
-            ' Like dbms, devid goes into MyRow as soon as the selection changes.
-            MyRow("devid") = myCB.SelectedValue
+            ' Like dbms, devid goes into MyRow only on save, from tbTyp through DeviceTyp.
             ' The selected id comes from this same table, so the lookup finds one row.
             tbTyp.Text = CType(myCB.DataSource, DataTable).Select("id=" & myCB.SelectedValue.ToString)(0)("name")
             btnSave.Enabled = True
@@ -331,8 +330,8 @@ Public Class FormSettingsDevices
     Private Sub tbServerTyp_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles tbServerTyp.Validating
         Try
             Dim DummyVariable As Integer
-            ' Only checks that the text converts to a number. The result is discarded.
-            DummyVariable = CInt(Convert.ToDouble(tbServerTyp.Text))
+            ' Only checks that the text is a whole number of digits only. The result is discarded.
+            DummyVariable = Integer.Parse(tbServerTyp.Text, Globalization.NumberStyles.None)
         Catch
             ' Undo reverts the last edit, and Cancel keeps the focus in the box.
             tbServerTyp.Undo()
@@ -342,8 +341,8 @@ Public Class FormSettingsDevices
 
     Private Sub tbServerTyp_Validated(sender As Object, e As System.EventArgs) Handles tbServerTyp.Validated
         Dim drr() As DataRow
-        ' The text is put into the filter unquoted, so it has to be a number.
-        drr = CType(cbServerTyp.DataSource, DataTable).Select("id=" & tbServerTyp.Text)
+        ' The id is compared as text, so an empty text (dbms null) matches no row.
+        drr = CType(cbServerTyp.DataSource, DataTable).Select("Convert(id, 'System.String') = '" & tbServerTyp.Text & "'")
         If drr.Count <> 1 Then
             cbServerTyp.SelectedIndex = -1
         Else

@@ -33,9 +33,12 @@ Public Class FormUser
 
         lblError.Text = ""
         btnSave.Enabled = False
+        ' ShowDialog resets DialogResult, so the result of the lookup in New is set here again.
+        If loadResult <> Windows.Forms.DialogResult.None Then Me.DialogResult = loadResult
     End Sub
 
     Dim idnr As Integer
+    Dim loadResult As DialogResult = Windows.Forms.DialogResult.None
 
     Sub GetUserdata()
 
@@ -65,7 +68,7 @@ Public Class FormUser
 
 
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            loadResult = Windows.Forms.DialogResult.Cancel
         End If
         Return
     End Sub

@@ -78,6 +78,27 @@ Public Class SettingsTests
         Assert.DoesNotContain(Rows(), Function(r) r(0) = "t7user")
     End Sub
 
+    ''' <summary>FormUser and FormSettingsDevices of an id without its row close with Cancel or Abort and do not open.</summary>
+    <Fact>
+    Public Sub UserAndDeviceFormsOfAMissingRowDoNotOpen()
+        Dim opened As New List(Of String)
+        Dim results As New List(Of DialogResult)
+        AppFixture.Answer = Function(f As Form)
+                                opened.Add(f.GetType.Name)
+                                f.DialogResult = DialogResult.OK
+                                Return True
+                            End Function
+        AppFixture.Ui(Sub()
+                          For Each f As Form In {CType(New FormUser("999"), Form), New FormSettingsDevices("999")}
+                              Using f
+                                  results.Add(f.ShowDialog(frmStartup))
+                              End Using
+                          Next
+                      End Sub)
+        Assert.Empty(opened)
+        Assert.Equal(New DialogResult() {DialogResult.Cancel, DialogResult.Abort}, results.ToArray)
+    End Sub
+
     <Fact>
     Public Sub UserOneIsNotDeleted()
         Show(Function(x) x.lblUsers)
@@ -118,6 +139,33 @@ Public Class SettingsTests
             AppFixture.Click(S.btnEdit)
             Assert.Equal("T7 device B", ModSQL.SQLGetStr("SELECT name FROM devices WHERE id = " & id))
 
+            ' Another server and device type, then Cancel: the device row stays as it was. A decimal
+            ' server type is refused.
+            SelectRow(id)
+            Dim refused As Boolean = False
+            AnswerWith(Of FormSettingsDevices)(Sub(f)
+                                                   f.cbServerTyp.SelectedValue = 1
+                                                   f.cbDeviceSelect.SelectedValue = 5
+                                                   f.tbServerTyp.Text = "0.4"
+                                                   refused = Not f.ValidateChildren()
+                                                   f.btnCancel.PerformClick()
+                                               End Sub)
+            AppFixture.Click(S.btnEdit)
+            Assert.True(refused, "0.4 as server type")
+            Assert.Equal("0 4", String.Join(" ", GetDeviceRow(id)("dbms"), GetDeviceRow(id)("devid")))
+
+            ' A device without its devicedb row (dbms null) opens with no server type.
+            ModSQL.SQLExec("DELETE FROM devicedb WHERE devid = " & id)
+            AppFixture.Ui(AddressOf ModSQL.LoadDevices)
+            Dim serverTyp As String = Nothing
+            SelectRow(id)
+            AnswerWith(Of FormSettingsDevices)(Sub(f)
+                                                   serverTyp = f.tbServerTyp.Text & "|" & f.cbServerTyp.SelectedIndex.ToString
+                                                   f.btnCancel.PerformClick()
+                                               End Sub)
+            AppFixture.Click(S.btnEdit)
+            Assert.Equal("|-1", serverTyp)
+
             SelectRow(id)
             AppFixture.Answer = AddressOf AppFixture.AnswerYes
             AppFixture.Click(S.btnDelete)
@@ -145,6 +193,43 @@ Public Class SettingsTests
             Assert.Contains(Rows(), Function(r) r(0) = "ExportName" AndAlso r(1) = "T7Export")
         Finally
             INI_Write("Application", "ExportName", old, IniFile)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The database type: the combo shows the INI's type 1, and a decimal that rounds to 0 or 1 is
+    ''' refused, also with a German decimal comma.
+    ''' </summary>
+    <Fact>
+    Public Sub IniDatabaseTypeIsShownAndTakesOnlyItsIds()
+        Dim old As String = ""
+        IniRead("Database", "DBTyp", IniFile, old)
+        Dim shown As Object = Nothing
+        Dim valid As New List(Of String)
+        Try
+            INI_Write("Database", "DBTyp", "1", IniFile)
+            Show(Function(x) x.lblIni)
+            AnswerWith(Of FormIni)(Sub(f)
+                                       shown = f.cbDbTypSelect.SelectedValue
+                                       Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                                       For Each t As String In {"0.4", "0,6"}
+                                           Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(If(t.Contains(","), "de-DE", "en-US"))
+                                           Try
+                                               f.tbDbTyp.Text = t
+                                               valid.Add(f.ValidateChildren().ToString)
+                                           Catch ex As Exception
+                                               valid.Add(ex.GetType.Name)
+                                           Finally
+                                               Threading.Thread.CurrentThread.CurrentCulture = culture
+                                           End Try
+                                       Next
+                                       f.btnCancel.PerformClick()
+                                   End Sub)
+            AppFixture.Click(S.btnEdit)
+            Assert.Equal(1, shown)
+            Assert.Equal({"False", "False"}, valid)
+        Finally
+            INI_Write("Database", "DBTyp", old, IniFile)
         End Try
     End Sub
 

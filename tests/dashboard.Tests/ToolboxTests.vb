@@ -78,6 +78,34 @@ Public Class ToolboxTests
         Assert.StartsWith("GS1-128" & vbLf & "Code 128 with FNC1", g.RichTextBox1.Text)
     End Sub
 
+    ''' <summary>Products: Edit of an entry without its xps row opens no dialog and writes no row.</summary>
+    <Fact>
+    Public Sub ProductEditOfAMissingEntryOpensNoDialog()
+        Dim f As FormMain = frmStartup
+        Dim opened As Boolean = False
+        Dim sql As String = "SELECT COUNT(*) FROM xps" & strSuffix & " WHERE xpsgroup = 1 AND xpscategory = 1 AND xpssubcategory = 3 AND xpsitem = 1 AND xpssubitem = 999"
+        AppFixture.Answer = Function(d As Form)
+                                Dim p As FormProductXps = TryCast(d, FormProductXps)
+                                If p Is Nothing Then Return AppFixture.AnswerYes(d)
+                                opened = True
+                                p.tbText1.Text = "T21"
+                                p.btnSave.PerformClick()
+                                Return True
+                            End Function
+        Try
+            AppFixture.Click(f.LblBtn7)
+            AppFixture.Click(f.cbProduct)
+            AppFixture.Ui(Sub() MenuAct = New ToolBoxMenu With {.Tag = 999})
+            AppFixture.Click(f.MdiGS1.btnEdit)
+            Assert.False(opened, "opened")
+            Assert.Equal(0, ModSQL.SQLGetInt(sql))
+        Finally
+            AppFixture.Answer = AddressOf AppFixture.AnswerYes
+            AppFixture.Ui(Sub() MenuAct = Nothing)
+            ModSQL.SQLExec("DELETE FROM xps" & strSuffix & " WHERE xpsgroup = 1 AND xpscategory = 1 AND xpssubcategory = 3 AND xpsitem = 1 AND xpssubitem = 999")
+        End Try
+    End Sub
+
     ''' <summary>Products: New with a template from the products folder, Edit, Delete, each in xps.</summary>
     <Fact>
     Public Sub ProductIsAddedEditedAndDeleted()
