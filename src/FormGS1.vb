@@ -356,7 +356,7 @@ Public Class FormGS1
                 id = MenuAct.Tag
 
                 RichTextBox1.Rtf = f.RichTextBox1.Rtf
-                SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = 3,
+                SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = ToolBoxState,
                                .item = 1, .subitem = id, .itemname = MenuAct.xpsitemname, .sub1 = f.tbText1.Text,
                                .sub2 = f.tbText2.Text, .sub3 = f.tbText3.Text, .data = f.tbData.Text,
                                .text = RichTextBox1.Rtf})
@@ -377,7 +377,7 @@ Public Class FormGS1
             If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 RichTextBox1.Rtf = f.RichTextBox1.Rtf
 
-                SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = 3,
+                SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = ToolBoxState,
                                .item = 1, .subitem = MenuAct.Tag, .itemname = MenuAct.xpsitemname, .sub1 = f.tbText1.Text,
                                .sub2 = f.tbText2.Text, .sub3 = f.tbText3.Text, .data = f.tbData.Text,
                                .text = RichTextBox1.Rtf})
@@ -395,7 +395,7 @@ Public Class FormGS1
         Else
             Using f As New FormOKDialog(My.Resources.ProductDelete, My.Resources.Delete, MessageBoxButtons.YesNo)
                 If f.ShowDialog(Me) = Windows.Forms.DialogResult.Yes Then
-                    DeleteXpsSubItem(1, 1, 3, 1, MenuAct.Tag)
+                    DeleteXpsSubItem(1, 1, ToolBoxState, 1, MenuAct.Tag)
                     ' The cleared MenuAct stays Nothing unless CreateMenu finds the remembered
                     ' tag. Otherwise MenuActSelect falls back to the first item.
                     MenuAct = Nothing

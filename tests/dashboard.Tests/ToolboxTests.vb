@@ -106,6 +106,33 @@ Public Class ToolboxTests
         End Try
     End Sub
 
+    ''' <summary>GS1: Edit of an entry saves it in the GS1 list, not as a product.</summary>
+    <Fact>
+    Public Sub GS1EntryIsEditedInItsOwnList()
+        Dim f As FormMain = frmStartup
+        Dim where As String = " FROM xps" & strSuffix & " WHERE xpsgroup = 1 AND xpscategory = 1 AND xpsitem = 1 AND xpssubitem = 1 AND xpssubcategory = "
+        Dim old As String = ModSQL.SQLGetStr("SELECT xpssub3" & where & "1")
+        Dim products As Integer = ModSQL.SQLGetInt("SELECT COUNT(*)" & where & "3")
+        AppFixture.Answer = Function(d As Form)
+                                Dim p As FormProductXps = TryCast(d, FormProductXps)
+                                If p Is Nothing Then Return AppFixture.AnswerYes(d)
+                                p.tbText3.Text = old & " T16"
+                                p.btnSave.PerformClick()
+                                Return True
+                            End Function
+        Try
+            AppFixture.Click(f.LblBtn7)
+            AppFixture.Click(f.cbGS1)
+            AppFixture.Click(f.MdiGS1.PanelItems.Controls.OfType(Of ToolBoxMenu).First(Function(t) CInt(t.Tag) = 1).Label2)
+            AppFixture.Click(f.MdiGS1.btnEdit)
+            Assert.Equal(old & " T16", ModSQL.SQLGetStr("SELECT xpssub3" & where & "1"))
+            Assert.Equal(products, ModSQL.SQLGetInt("SELECT COUNT(*)" & where & "3"))
+        Finally
+            AppFixture.Answer = AddressOf AppFixture.AnswerYes
+            ModSQL.SQLExec("UPDATE xps" & strSuffix & " SET xpssub3 = '" & old & "' WHERE xpsgroup = 1 AND xpscategory = 1 AND xpsitem = 1 AND xpssubitem = 1 AND xpssubcategory = 1")
+        End Try
+    End Sub
+
     ''' <summary>Products: New with a template from the products folder, Edit, Delete, each in xps.</summary>
     <Fact>
     Public Sub ProductIsAddedEditedAndDeleted()
