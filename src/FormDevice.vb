@@ -76,6 +76,7 @@ Public Class FormDevice
     Public Sub ClearDevices()
         For i As Integer = 0 To devicepanels.Count - 1
             If Me.Controls.Contains(devicepanels(i)) Then Me.Controls.Remove(devicepanels(i))
+            devicepanels(i).Dispose()
         Next
         devicepanels.Clear()
     End Sub
@@ -390,13 +391,15 @@ Public Class FormDevice
     Private Sub backgroundWorker1_RunWorkerCompleted(ByVal sender As Object,
         ByVal e As RunWorkerCompletedEventArgs)
 
-        Dim dd As DeviceData = CType(e.Result, DeviceData)
-        Dim row = GetDeviceRow(dd.id)
+        ' e.Result rethrows a DoWork error, so the device id comes from the worker's own entry.
+        Dim id As Integer = bgwids(bgws.IndexOf(sender))
+        Dim row = GetDeviceRow(id)
         ' No cancellation is requested, so this branch leaves the row unchanged.
         If e.Cancelled = True Then
         ElseIf e.Error IsNot Nothing Then
             If row IsNot Nothing Then row("dbactive") = 0
         Else
+            Dim dd As DeviceData = CType(e.Result, DeviceData)
             If row IsNot Nothing And dd.dbactive = 1 Then
                 row("dbactive") = 1
                 ' Only manid 1 reads serial, software and calibration date from the device
@@ -415,9 +418,9 @@ Public Class FormDevice
             ElseIf row IsNot Nothing Then
                 row("dbactive") = -1
             End If
-            frmStartup.UpdateDeviceLabels()
-            frmStartup.MdiDevices.UpdateDevice(dd.id)
         End If
+        frmStartup.UpdateDeviceLabels()
+        frmStartup.MdiDevices.UpdateDevice(id)
     End Sub
 
     ''' <summary>

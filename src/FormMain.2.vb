@@ -225,7 +225,9 @@ Partial Public Class FormMain
         End Using
     End Sub
     Private Sub ToolStripProgressBar1_Paint(sender As Object, e As PaintEventArgs) Handles ToolStripProgressBar1.Paint
-        TextRenderer.DrawText(e.Graphics, "I have to wait ...", New Font("Segoe UI", 12, FontStyle.Regular), New Point(10, 0), Color.DarkGreen)
+        Using waitFont As New Font("Segoe UI", 12, FontStyle.Regular)
+            TextRenderer.DrawText(e.Graphics, "I have to wait ...", waitFont, New Point(10, 0), Color.DarkGreen)
+        End Using
     End Sub
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         ' Message numbers 256 to 265 are the Win32 keyboard messages and 512 to 526 the mouse
@@ -237,8 +239,8 @@ Partial Public Class FormMain
         Return False
     End Function
     Public Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
-        ' The button stays disabled until a successful run reaches RunWorkerCompleted, which
-        ' re-enables it.
+        ' The button stays disabled until the run reaches RunWorkerCompleted, which re-enables
+        ' it; a search that does not start leaves it enabled unless a run is still busy.
         btnSearch.Enabled = False
         Cursor = Cursors.WaitCursor
         If ViewState = MainFormView.Analyses Then
@@ -259,6 +261,8 @@ Partial Public Class FormMain
                     If BackgroundWorker1.IsBusy Then WaitDialog.ShowDialog(Me)
                 Case MainFormView.Process
             End Select
+        Else
+            btnSearch.Enabled = Not BackgroundWorker1.IsBusy
         End If
         Cursor = Cursors.Default
     End Sub
@@ -308,10 +312,10 @@ Partial Public Class FormMain
                 End If
             End While
             If WaitDialog IsNot Nothing Then
-                ' This closes the wait dialog the same way after the load threw. The error itself
-                ' is not shown here.
+                ' This closes the wait dialog the same way after the load threw.
                 WaitDialog.DialogResult = Windows.Forms.DialogResult.OK
             End If
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, My.Resources.mainTitle)
         Else
             If WaitDialog IsNot Nothing Then WaitDialog.DialogResult = Windows.Forms.DialogResult.OK
             Select Case ViewState
@@ -397,8 +401,8 @@ Partial Public Class FormMain
                         UpdateDeviceLabels()
                     End If
             End Select
-            btnSearch.Enabled = True
         End If
+        btnSearch.Enabled = True
         ' The flag is cleared on every outcome, so the next plain search does not move the date
         ' pickers and device labels again.
         ReportFilter.Filtered = False

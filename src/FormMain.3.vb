@@ -107,6 +107,8 @@ Partial Public Class FormMain
         Dim LngReply As MsgBoxResult
         If lang = "en" Then
             LngMessage = String.Format(My.Resources.settingsRes.DlgChangeLang, My.Resources.Resources.English)
+        ElseIf lang = "fr" Then
+            LngMessage = String.Format(My.Resources.settingsRes.DlgChangeLang, My.Resources.Resources.French)
         Else
             LngMessage = String.Format(My.Resources.settingsRes.DlgChangeLang, My.Resources.Resources.German)
         End If

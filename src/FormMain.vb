@@ -103,8 +103,8 @@ Partial Public Class FormMain
                 lbl.Text = dr("Id").ToString
                 lbl.ForeColor = Color.White
                 lbl.BackColor = Color.Transparent
-                ' The highlighted colours are used only when both dbactive and active are 1.
-                ' UpdateDeviceLabels later passes True for every status.
+                ' The highlighted colours are used only when both dbactive and active are 1, as
+                ' in UpdateDeviceLabels.
                 If dr("dbactive") = 1 And dr("active") = 1 Then
                     lbl.ForeColor = GetDeviceForeColor(1, True)
                     lbl.BackColor = GetDeviceBackColor(1, True)
@@ -141,8 +141,8 @@ Partial Public Class FormMain
                     ' A DBNull status is shown as status 0.
                     If dr("dbactive") IsNot DBNull.Value Then
                         Dim status As Integer = dr("dbactive")
-                        lbl.ForeColor = GetDeviceForeColor(status, True)
-                        lbl.BackColor = GetDeviceBackColor(status, True)
+                        lbl.ForeColor = GetDeviceForeColor(status, dr("active") = 1)
+                        lbl.BackColor = GetDeviceBackColor(status, dr("active") = 1)
                     Else
                         lbl.ForeColor = GetDeviceForeColor(0, True)
                         lbl.BackColor = GetDeviceBackColor(0, True)

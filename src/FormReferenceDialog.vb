@@ -23,14 +23,14 @@ Public Class FormReferenceDialog
         btnOK.Text = "OK"
         btnOK.Left = 9
         btnCancel.Visible = False
-        ' Styles are tested bitwise; plain OK (0) matches neither bit and alone leaves Cancel
-        ' hidden.
-        If (mystyle And MessageBoxButtons.YesNo) > 0 Then
+        ' Styles are values, not flags: only YesNo and OKCancel show Cancel; any other style
+        ' leaves a lone OK.
+        If mystyle = MessageBoxButtons.YesNo Then
             btnOK.Visible = True
             btnOK.Text = My.Resources.Yes
             btnCancel.Visible = True
             btnCancel.Text = My.Resources.No
-        ElseIf (mystyle And MessageBoxButtons.OKCancel) > 0 Then
+        ElseIf mystyle = MessageBoxButtons.OKCancel Then
             btnOK.Visible = True
             btnOK.Text = My.Resources.Ok
             btnCancel.Visible = True
@@ -66,18 +66,18 @@ Public Class FormReferenceDialog
         AddHandler ListBox1.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
     End Sub
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        If (mystyle And MessageBoxButtons.YesNo) > 0 Then
+        If mystyle = MessageBoxButtons.YesNo Then
             Me.DialogResult = Windows.Forms.DialogResult.Yes
-        ElseIf (mystyle And MessageBoxButtons.OKCancel) > 0 Then
+        ElseIf mystyle = MessageBoxButtons.OKCancel Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        If (mystyle And MessageBoxButtons.YesNo) > 0 Then
+        If mystyle = MessageBoxButtons.YesNo Then
             Me.DialogResult = Windows.Forms.DialogResult.No
-        ElseIf (mystyle And MessageBoxButtons.OKCancel) > 0 Then
+        ElseIf mystyle = MessageBoxButtons.OKCancel Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
     End Sub

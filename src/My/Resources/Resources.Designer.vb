@@ -957,6 +957,15 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  Sucht eine lokalisierte Zeichenfolge, die French ähnelt.
+        '''</summary>
+        Friend ReadOnly Property French() As String
+            Get
+                Return ResourceManager.GetString("French", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Sucht eine lokalisierte Zeichenfolge, die German ähnelt.
         '''</summary>
         Friend ReadOnly Property German() As String
