@@ -83,6 +83,13 @@ Public Class ChartTests
         Assert.True(frmStartup.PanelHeader2.Visible)
         Assert.False(frmStartup.btnFullscreen.Visible)
         Assert.Equal(MainFormView.Chart, ViewState)
+        ' Menu 6 enters full screen again, and its button leaves it again.
+        Assert.True(frmStartup.lblMenu6.Visible)
+        AppFixture.Click(frmStartup.lblMenu6)
+        Assert.False(frmStartup.PanelLeft.Visible)
+        Assert.True(frmStartup.btnFullscreen.Visible)
+        AppFixture.Click(frmStartup.btnFullscreen)
+        Assert.True(frmStartup.PanelLeft.Visible)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

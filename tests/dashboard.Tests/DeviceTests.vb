@@ -191,8 +191,14 @@ Public Class DeviceTests
             Else
                 AppFixture.Ui(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tile(601), New Object() {EventArgs.Empty}))
             End If
-            AppFixture.Ui(Sub() active = ModSQL.ReportDevices.Contains(601))
+            Dim idColour As Color
+            AppFixture.Ui(Sub()
+                              active = ModSQL.ReportDevices.Contains(601)
+                              idColour = frmStartup.PanelLeftContentDevices.Controls.OfType(Of Label).First(Function(l) l.Text = "601").BackColor
+                          End Sub)
             Assert.Equal([step].EndsWith("1"), active)
+            ' The reachable device's ID label is highlighted only while it is switched on.
+            Assert.Equal(If(active, myColor.db_green, myColor.db_midgray), idColour)
         Next
     End Sub
 
@@ -224,6 +230,24 @@ Public Class DeviceTests
                       End Sub)
         Assert.Equal(myColor.db_red, colour)
         Assert.Equal(myColor.db_red, label)
+    End Sub
+
+    <Fact>
+    Public Sub ScanWhoseDatabaseTestThrowsLeavesTheTileIdle()
+        ' The worker of device 600 ends with an error, as an OLEDB test does without the Jet
+        ' provider (here Mono's OleDb stub would end the process from its finalizer).
+        SelectDevice(600)
+        Dim d As FormDevice = frmStartup.MdiDevices
+        Dim field = Function(name As String) GetType(FormDevice).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
+        Dim worker As ComponentModel.BackgroundWorker = CType(field("bgws"), List(Of ComponentModel.BackgroundWorker))(CType(field("bgwids"), List(Of Integer)).IndexOf(600))
+        Dim busy As Boolean = True
+        AppFixture.Ui(Sub()
+                          Tile(600).ProgressBar1.Visible = True
+                          GetType(FormDevice).GetMethod("backgroundWorker1_RunWorkerCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, New Object() {worker, New ComponentModel.RunWorkerCompletedEventArgs(Nothing, New InvalidOperationException("provider not registered"), False)})
+                          busy = Tile(600).ProgressBar1.Visible
+                      End Sub)
+        Assert.Equal(0, DbActive(600))
+        Assert.False(busy)
     End Sub
 
     <Fact>

@@ -122,6 +122,26 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub FailedSearchShowsItsErrorAndSearchStaysPossible()
+        ' A report without a time fails the grading of a reference search.
+        Exec("INSERT INTO Reports (DeviceID, ReportID, Reference, OverallGrade) VALUES (301, 9, 'R3-NOTIME', '3.0/10/660')")
+        AppFixture.Dialogs.Clear()
+        Try
+            EnterReference("R3-NOTIME")
+            Assert.Contains(Global.dashboard.My.Resources.Resources.mainTitle, String.Join(" ", AppFixture.Dialogs))
+            Assert.True(f.btnSearch.Enabled)
+        Finally
+            Exec("DELETE FROM Reports WHERE DeviceID = 301 AND ReportID = 9")
+            EnterReference("")
+            AppFixture.Ui(Sub()
+                              f.dtpFrom.Value = #5/1/2030#
+                              f.dtpTo.Value = #5/31/2030#
+                          End Sub)
+        End Try
+        Assert.Equal({"301/1", "301/2", "302/1"}, Search().OrderBy(Function(s) s))
+    End Sub
+
+    <Fact>
     Public Sub GradeChoiceAndMenusChangeTheList()
         Dim r As FormReport = f.MdiReports
         Assert.Equal({"301/1", "301/2", "302/1"}, Search().OrderBy(Function(s) s))

@@ -22,6 +22,25 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub FrenchButtonAsksForFrench()
+        Dim asked As New List(Of String)
+        AppFixture.Answer = Function(dlg As Form)
+                                asked.Add(String.Join(" ", AppFixture.AllControls(dlg).OfType(Of Label).Select(Function(l) l.Text)))
+                                AppFixture.AllControls(dlg).OfType(Of Button).First(Function(b) b.Text = Global.dashboard.My.Resources.Resources.No).PerformClick()
+                                Return True
+                            End Function
+        Try
+            AppFixture.Click(frmStartup.btnLangFr)
+        Finally
+            AppFixture.Answer = AddressOf AppFixture.AnswerYes
+        End Try
+        Assert.Contains(String.Format(Global.dashboard.My.Resources.settingsRes.DlgChangeLang, Global.dashboard.My.Resources.Resources.French), String.Join(" ", asked))
+        Dim lang As String = Nothing
+        Assert.True(IniRead("Application", "Language", IniFile, lang))
+        Assert.Equal("en", lang)
+    End Sub
+
+    <Fact>
     Public Sub HeaderButtonsSwitchTheView()
         Dim f As FormMain = frmStartup
         Dim cases As New List(Of Tuple(Of Label, MainFormView, Form)) From {
