@@ -23,19 +23,6 @@ Public Class HelperTests
     End Sub
 
     <Fact>
-    Public Sub ReferenceDialogAnswersByItsButtonStyle()
-        Dim yes As String = Global.dashboard.My.Resources.Resources.Yes
-        For Each c In {Tuple.Create(MessageBoxButtons.YesNo, yes, DialogResult.Yes), Tuple.Create(MessageBoxButtons.OKCancel, Global.dashboard.My.Resources.Resources.Ok, DialogResult.OK),
-                       Tuple.Create(MessageBoxButtons.RetryCancel, "OK", DialogResult.OK)}
-            Using dlg As New FormReferenceDialog("m", "t", c.Item1, New DataTable)
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg.btnOK, New Object() {EventArgs.Empty})
-                Assert.Equal(c.Item2, dlg.btnOK.Text)
-                Assert.Equal(c.Item3, dlg.DialogResult)
-            End Using
-        Next
-    End Sub
-
-    <Fact>
     Public Sub CipherRoundTrip()
         Dim c As String = encodeCipher("geheim", "<CIPHER_KEY>")
         Assert.NotEqual("geheim", c)

@@ -41,6 +41,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ReferenceDialogAnswersByItsButtonStyle()
+        Dim yes As String = Global.dashboard.My.Resources.Resources.Yes
+        For Each c In {Tuple.Create(MessageBoxButtons.YesNo, yes, DialogResult.Yes), Tuple.Create(MessageBoxButtons.OKCancel, Global.dashboard.My.Resources.Resources.Ok, DialogResult.OK),
+                       Tuple.Create(MessageBoxButtons.RetryCancel, "OK", DialogResult.OK)}
+            Dim text As String = "", result As DialogResult
+            AppFixture.Ui(Sub()
+                              Using dlg As New FormReferenceDialog("m", "t", c.Item1, New DataTable)
+                                  GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg.btnOK, New Object() {EventArgs.Empty})
+                                  text = dlg.btnOK.Text
+                                  result = dlg.DialogResult
+                              End Using
+                          End Sub)
+            Assert.Equal(c.Item2, text)
+            Assert.Equal(c.Item3, result)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub HeaderButtonsSwitchTheView()
         Dim f As FormMain = frmStartup
         Dim cases As New List(Of Tuple(Of Label, MainFormView, Form)) From {
