@@ -1023,7 +1023,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Sucht eine lokalisierte Zeichenfolge, die Language as classes ähnelt.
+        '''  Sucht eine lokalisierte Zeichenfolge, die Class ähnelt.
         '''</summary>
         Friend ReadOnly Property LangClass() As String
             Get
@@ -1548,7 +1548,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Sucht eine lokalisierte Zeichenfolge, die No ähnelt.
+        '''  Sucht eine lokalisierte Zeichenfolge, die NR ähnelt.
         '''</summary>
         Friend ReadOnly Property NoReadShort() As String
             Get
