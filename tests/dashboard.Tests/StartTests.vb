@@ -69,7 +69,7 @@ Public Class StartTests
             Dim text As String = "", result As DialogResult
             AppFixture.Ui(Sub()
                               Using dlg As New FormReferenceDialog("m", "t", c.Item1, New DataTable)
-                                  GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg.btnOK, New Object() {EventArgs.Empty})
+                                  AppFixture.Click(dlg.btnOK)
                                   text = dlg.btnOK.Text
                                   result = dlg.DialogResult
                               End Using
