@@ -1195,7 +1195,7 @@ Public Class FormProcess
     ''' A click makes that grade the threshold and marks every worse grade. A click on F matches no
     ''' branch and only recomputes.
     ''' </summary>
-    Private Sub GradePanelMF_Click(sender As Object, e As EventArgs) Handles GradePanelF.Click, GradePanelD.Click, GradePanelC.Click, GradePanelB.Click, GradePanelA.Click
+    Private Sub GradePanel_Click(sender As Object, e As EventArgs) Handles GradePanelF.Click, GradePanelD.Click, GradePanelC.Click, GradePanelB.Click, GradePanelA.Click
         If CType(sender, GradePanel).Name = "GradePanelA" Then
             GradePanelA.Selected = False
             GradePanelB.Selected = True
