@@ -7,7 +7,7 @@ Public Class FormReferenceDialog
     ''' dtReferences.
     ''' </summary>
     Public OptionSelected As Integer
-    Private Sub FormOptionDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormReferenceDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Panel1.BackColor = myColor.PanelDialogBackColor
         lblHeader.BackColor = myColor.LabelBackColor
     End Sub
