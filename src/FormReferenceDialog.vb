@@ -42,7 +42,6 @@ Public Class FormReferenceDialog
 
         OptionSelected = 0
         ListBoxFill(dtReferences)
-        Dim sel = OptionSelected
     End Sub
     Private Sub ListBoxFill(dtReferences As DataTable)
         ' Detached so rebinding and SelectedIndex = 0 don't fire it; OptionSelected is already 0.
