@@ -129,7 +129,7 @@ Public Class FormCodeWidth
         ' Row 0 is X in both row layouts (CodeGridRow1D and CodeGridRow1DVar), so this check needs
         ' no symbology switch.
         If e.RowIndex = CodeGridRow1D.XModul Then
-            xmodul = Convert.ToDouble(dgvCode.Rows(0).Cells(1).Value)
+            xmodul = Convert.ToDouble(dgvCode.Rows(CodeGridRow1D.XModul).Cells(1).Value)
             ListXModulFill()
             ListModulFill()
             ListHeightFill()
@@ -140,19 +140,19 @@ Public Class FormCodeWidth
                 Select Case e.RowIndex
                     Case CodeGridRow1D.Ratio
                         Try
-                            ratio = Convert.ToDouble(dgvCode.Rows(1).Cells(1).Value)
+                            ratio = Convert.ToDouble(dgvCode.Rows(CodeGridRow1D.Ratio).Cells(1).Value)
                             ListModulFill()
                         Catch ex As Exception
                             ratio = 2.5
                         End Try
                     Case CodeGridRow1D.BarChars
-                        chars = CInt(Convert.ToDouble(dgvCode.Rows(2).Cells(1).Value))
+                        chars = CInt(Convert.ToDouble(dgvCode.Rows(CodeGridRow1D.BarChars).Cells(1).Value))
                         ' An odd count is not allowed for ITF. The value is cleared, and BarCalc
                         ' then shows no barcode.
                         If CodeWidthState = CodeWidthView.ITF And chars Mod 2 <> 0 Then
                             barvalue = ""
                         Else
-                            barvalue = dgvCode.Rows(3).Cells(1).Value.Trim
+                            barvalue = dgvCode.Rows(CodeGridRow1D.BarValue).Cells(1).Value.Trim
                             ' A count that does not match the current value replaces that value
                             ' with generated digits, taking the last digit of 1, 2, 3 … in turn;
                             ' e.g. 12 gives "123456789012".
@@ -164,9 +164,9 @@ Public Class FormCodeWidth
                                 barchars = chars
                             End If
                         End If
-                        dgvCode.Rows(3).Cells(1).Value = barvalue
+                        dgvCode.Rows(CodeGridRow1D.BarValue).Cells(1).Value = barvalue
                     Case CodeGridRow1D.BarValue
-                        With dgvCode.Rows(3).Cells(1)
+                        With dgvCode.Rows(CodeGridRow1D.BarValue).Cells(1)
                             If .Value Is Nothing OrElse IsDBNull(.Value) Then
                                 barvalue = ""
                                 .Value = barvalue
@@ -181,13 +181,13 @@ Public Class FormCodeWidth
                         End Select
                         ' ITF example: "12345" becomes "012345", with a count of 6 and 3 pairs.
                         barchars = barvalue.Length
-                        dgvCode.Rows(3).Cells(1).Value = barvalue
-                        dgvCode.Rows(2).Cells(1).Value = barchars.ToString
-                        dgvCode.Rows(4).Cells(1).Value = (barchars / 2).ToString
+                        dgvCode.Rows(CodeGridRow1D.BarValue).Cells(1).Value = barvalue
+                        dgvCode.Rows(CodeGridRow1D.BarChars).Cells(1).Value = barchars.ToString
+                        dgvCode.Rows(CodeGridRow1D.BarPairs).Cells(1).Value = (barchars / 2).ToString
                 End Select
             Case CodeWidthView.EAN13
                 If e.RowIndex = CodeGridRow1DVar.BarValue Then
-                    With dgvCode.Rows(1).Cells(1)
+                    With dgvCode.Rows(CodeGridRow1DVar.BarValue).Cells(1)
                         If .Value Is Nothing OrElse IsDBNull(.Value) Then
                             barvalue = ""
                             .Value = barvalue
@@ -198,10 +198,10 @@ Public Class FormCodeWidth
                     If barvalue.Length < 13 Then barvalue = ("4012345678912" & barvalue).Substring(barvalue.Length)
                     ' Longer input is cut to its first 13 characters.
                     If barvalue.Length > 13 Then barvalue = barvalue.Substring(0, 13)
-                    dgvCode.Rows(1).Cells(1).Value = barvalue
+                    dgvCode.Rows(CodeGridRow1DVar.BarValue).Cells(1).Value = barvalue
                 End If
             Case CodeWidthView.Code128
-                With dgvCode.Rows(1).Cells(1)
+                With dgvCode.Rows(CodeGridRow1DVar.BarValue).Cells(1)
                     If .Value Is Nothing OrElse IsDBNull(.Value) Then
                         barvalue = ""
                         .Value = barvalue
