@@ -8,7 +8,7 @@ Public Class FormGS1
             Dim cp = MyBase.CreateParams
             ' ORs one extra extended window style bit onto the base parameters and keeps every
             ' style the base class already set.
-            cp.ExStyle = cp.ExStyle Or 33554432
+            cp.ExStyle = cp.ExStyle Or &H2000000
             Return cp
         End Get
     End Property
