@@ -416,7 +416,7 @@ Public Class FormGS1
     ''' MenuAct must not be Nothing here, because its name and labels are read.
     ''' </summary>
     Public Sub SaveXpsProduct(id As Integer)
-        SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = 3,
+        SaveXpsSubItem(New XpsSubItem With {.group = 1, .category = 1, .subcategory = ToolBoxView.Product,
             .item = 1, .subitem = id, .itemname = MenuAct.xpsitemname, .sub1 = MenuAct.Label1.Text,
             .sub2 = MenuAct.Label2.Text, .sub3 = MenuAct.Label3.Text, .data = "", .text = RichTextBox1.Rtf})
     End Sub
