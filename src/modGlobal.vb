@@ -782,8 +782,8 @@ Module modGlobal
 
     Public Sub SetLabelCheckBox(ByVal myLabel As Label, ByVal checked As Boolean)
 
-        Dim name2 As String = myLabel.Name
-        Dim name1 As String = name2.Substring(name2.Length - 1, 1)
+        Dim labelName As String = myLabel.Name
+        Dim lastChar As String = labelName.Substring(labelName.Length - 1, 1)
 
         If checked = True Then
             myLabel.BackColor = myColor.LabelSelectBackColor
