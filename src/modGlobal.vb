@@ -840,13 +840,13 @@ Module modGlobal
         End If
     End Function
     Public Function GetDateLocale(ByVal dateformat As Integer) As String
-        If dateformat = 1 Then
+        If dateformat = DateLocale.US Then
             Return "en-US"
-        ElseIf dateformat = 2 Then
+        ElseIf dateformat = DateLocale.NL Then
             Return "nl-NL"
-        ElseIf dateformat = 3 Then
+        ElseIf dateformat = DateLocale.GB Then
             Return "en-GB"
-        ElseIf dateformat = 4 Then
+        ElseIf dateformat = DateLocale.FR Then
             Return "fr-FR"
         Else
             Return "de-DE"
