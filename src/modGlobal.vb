@@ -520,13 +520,11 @@ Module modGlobal
 
     Public Function UnixTicksToDotNetTicks(ByVal ticks As Long) As Long
         Dim date1970 As Long = DateTime.Parse("01/01/1970 00:00:00").Ticks
-        Dim dateUnix = date1970 + ticks * 10000000
-        Return dateUnix
+        Return date1970 + ticks * 10000000
     End Function
     Public Function DotNetTicksToUnixTicks(ByVal ticks As Long) As Long
         Dim date1970 As Long = DateTime.Parse("01/01/1970 00:00:00").Ticks
-        Dim dateUnix = CLng(Int((ticks - date1970) / 10 ^ 7))
-        Return dateUnix
+        Return CLng(Int((ticks - date1970) / 10 ^ 7))
     End Function
 
     Public Function Right(ByVal Value As String, ByVal Length As Integer) As String
@@ -536,8 +534,7 @@ Module modGlobal
         Return Value.Substring(Value.Length - Length)
     End Function
     Public Function ReplaceNewline(ByVal x As String) As String
-        Dim y As String = x.Replace(vbCrLf, "<CR><LF>").Replace(vbLf, "<LF>").Replace(vbCr, "<CR>")
-        Return y
+        Return x.Replace(vbCrLf, "<CR><LF>").Replace(vbLf, "<LF>").Replace(vbCr, "<CR>")
     End Function
 
 
