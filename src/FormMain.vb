@@ -106,8 +106,8 @@ Partial Public Class FormMain
                 ' The highlighted colours are used only when both dbactive and active are 1, as
                 ' in UpdateDeviceLabels.
                 If dr("dbactive") = 1 And dr("active") = 1 Then
-                    lbl.ForeColor = GetDeviceForeColor(1, True)
-                    lbl.BackColor = GetDeviceBackColor(1, True)
+                    lbl.ForeColor = GetDeviceForeColor(Dbdevactive.Active, True)
+                    lbl.BackColor = GetDeviceBackColor(Dbdevactive.Active, True)
                 Else
                     lbl.ForeColor = GetDeviceForeColor(dr("dbactive"), False)
                     lbl.BackColor = GetDeviceBackColor(dr("dbactive"), False)
@@ -144,8 +144,8 @@ Partial Public Class FormMain
                         lbl.ForeColor = GetDeviceForeColor(status, dr("active") = 1)
                         lbl.BackColor = GetDeviceBackColor(status, dr("active") = 1)
                     Else
-                        lbl.ForeColor = GetDeviceForeColor(0, True)
-                        lbl.BackColor = GetDeviceBackColor(0, True)
+                        lbl.ForeColor = GetDeviceForeColor(Dbdevactive.Inactive, True)
+                        lbl.BackColor = GetDeviceBackColor(Dbdevactive.Inactive, True)
                     End If
                 End If
             End If
