@@ -207,15 +207,15 @@ Partial Public Class FormMain
                 ' characters outside ASCII become question marks. Any other value falls back to
                 ' UTF-8 with a byte order mark.
                 Select Case AnalysisEncoding
-                    Case 1
+                    Case TextEncoding.UTF8BOM
                         aEncoding = Encoding.UTF8
-                    Case 2
+                    Case TextEncoding.UTF8
                         aEncoding = New System.Text.UTF8Encoding(False)
-                    Case 3
+                    Case TextEncoding.Unicode
                         aEncoding = Encoding.Unicode
-                    Case 4
+                    Case TextEncoding.ISOLatin1
                         aEncoding = Encoding.GetEncoding("iso-8859-1")
-                    Case 5
+                    Case TextEncoding.ASCII
                         aEncoding = Encoding.ASCII
                     Case Else
                         aEncoding = Encoding.UTF8
