@@ -44,17 +44,17 @@ Partial Public Class FormMain
         vCounter = Me.cbGS1.Top + Me.cbGS1.Height + 2
         If [state] Then
             ' Gs1SubMenu must be filled before this runs; Nothing throws here.
-            For Each SModeKox As CheckBox In Gs1SubMenu
-                SModeKox.Top = vCounter + 0
-                SModeKox.Visible = True
-                vCounter += SModeKox.Height + 2
+            For Each Gs1Box As CheckBox In Gs1SubMenu
+                Gs1Box.Top = vCounter + 0
+                Gs1Box.Visible = True
+                vCounter += Gs1Box.Height + 2
             Next
             ' vCounter already holds the 2 gap, so cbProduct ends 10 below the last box, the same
             ' gap as the hidden layout.
             Me.cbProduct.Top = vCounter + 8
         Else
-            For Each SModeKox As CheckBox In Gs1SubMenu
-                SModeKox.Visible = False
+            For Each Gs1Box As CheckBox In Gs1SubMenu
+                Gs1Box.Visible = False
             Next
             Me.cbProduct.Top = Me.cbGS1.Top + Me.cbGS1.Height + 10
 
@@ -62,8 +62,8 @@ Partial Public Class FormMain
     End Sub
     Public Sub GS1SubMenuUnselect()
         ' Unchecking raises CheckedChanged on each box that was checked.
-        For Each Gs1Kox As CheckBox In Gs1SubMenu
-            Gs1Kox.Checked = False
+        For Each Gs1Box As CheckBox In Gs1SubMenu
+            Gs1Box.Checked = False
         Next
     End Sub
 
