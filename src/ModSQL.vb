@@ -2340,7 +2340,7 @@ Module ModSQL
 
     Private Function DeviceDbms(DeviceId As Integer) As DBMS
         Dim devrow As DataRow = GetDeviceRow(DeviceId)
-        If devrow Is Nothing OrElse IsDBNull(devrow("dbms")) Then Return CType(maindbms, DBMS)
+        If devrow Is Nothing OrElse IsDBNull(devrow("dbms")) Then Return maindbms
         Return CType(CInt(devrow("dbms")), DBMS)
     End Function
 
