@@ -54,7 +54,7 @@ Module ModSQL
     ''' </summary>
     Public Sub UpdateDB()
 
-        GetDbConn(1, "devpc.example\SQLEXPRESS01", CStr(0), "dashboard", "sa", strPW)
+        GetDbConn(MSSQL, "devpc.example\SQLEXPRESS01", CStr(0), "dashboard", "sa", strPW)
 
         If TestTable(strDB, "AuditTrail") = False Then
             SQLExec("CREATE TABLE AuditTrail (" &
@@ -1221,7 +1221,7 @@ Module ModSQL
                               dbuser As String,
                               dbpass As String) As String
         Select Case dbms
-            Case 0
+            Case MySQL
                 If dbname.Trim.Length > 0 Then
                     GetDbConn = "server=" & dbserver &
                     ";port=" & dbport &
@@ -1236,7 +1236,7 @@ Module ModSQL
                     ";pwd=" & dbpass &
                     ";DefaultCommandTimeout=120;SSLMode=None;"
                 End If
-            Case 1
+            Case MSSQL
 
                 If dbuser.Length > 0 Then
                     If dbname.Trim.Length > 0 Then
@@ -1252,7 +1252,7 @@ Module ModSQL
                     End If
                 End If
 
-            Case 2
+            Case OLEDB
                 GetDbConn = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & dbname & ";"
             Case Else
                 GetDbConn = ""
