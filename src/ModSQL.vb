@@ -2002,7 +2002,7 @@ Module ModSQL
                     End If
 
                 Case Manufacturer.Axicon
-                    If devrow("devid") = 12 Then
+                    If devrow("devid") = DeviceType.BS15500 Then
                         Try
                             rh = Image.FromFile(System.IO.Path.Combine(devrow("syncpath"),
                                                   "image",
