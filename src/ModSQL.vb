@@ -1954,7 +1954,7 @@ Module ModSQL
                 strval = Drow("ParameterValue").ToString.Trim
                 If strval.Substring(strval.Length - 1, 1) = Chr(&H22) Then
                     strval = strval.Substring(0, strval.Length - 1)
-                    strval = (Double.Parse(strval, System.Globalization.CultureInfo.InvariantCulture) * 25.4).ToString("0.000") & "mm"
+                    strval = (Double.Parse(strval, System.Globalization.CultureInfo.InvariantCulture) * inch).ToString("0.000") & "mm"
                     Drow("ParameterValue") = strval
                 End If
             End If
