@@ -894,7 +894,7 @@ Module ModSQL
                                    "FROM xps" & strSuffix & " " &
                                    "WHERE xpsgroup = " & 1.ToString & " " &
                                    "AND xpscategory = " & 1.ToString & " " &
-                                   "AND xpssubcategory = " & 3.ToString)
+                                   "AND xpssubcategory = " & ToolBoxView.Product.ToString("d"))
     End Function
 
     ''' <summary>
@@ -921,7 +921,7 @@ Module ModSQL
                                    "FROM xps" & strSuffix & " " &
                                    "WHERE xpsgroup = " & 1.ToString & " " &
                                    "AND xpscategory = " & 1.ToString & " " &
-                                   "AND xpssubcategory = " & 3.ToString & " " &
+                                   "AND xpssubcategory = " & ToolBoxView.Product.ToString("d") & " " &
                                    "AND xpssubitem = " & subitem.ToString)
 
     End Function
