@@ -125,9 +125,7 @@ Module ModSqliteDB
     End Function
 
     Function SchemaExists(SchemaName As String) As Boolean
-        Dim f As Boolean = False
-
-        Return f
+        Return False
     End Function
 
     Sub CreateDB()
