@@ -47,7 +47,7 @@ Public Class FormIni
         ' first fires on a real user or code selection.
         AddHandler cbDbTypSelect.SelectedIndexChanged, AddressOf cbDbTypSelect_SelectedIndexChanged
     End Sub
-    Private Sub FormUser_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormIni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Set Text Padding
         SetPadding(tbDbTyp, New Padding(5, 4, 3, 1))
