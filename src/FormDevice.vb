@@ -437,8 +437,8 @@ Public Class FormDevice
             Dim row = GetDeviceRow(DeviceID)
             If row IsNot Nothing Then
                 If row("manid") <> Manufacturer.MICROSCAN Then
-                    Using _FormOKDialog As New FormOKDialog(My.Resources.DeviceActionNotAvailable, My.Resources.NotAvailable, MessageBoxButtons.OK)
-                        _FormOKDialog.ShowDialog(Me)
+                    Using dlg As New FormOKDialog(My.Resources.DeviceActionNotAvailable, My.Resources.NotAvailable, MessageBoxButtons.OK)
+                        dlg.ShowDialog(Me)
                     End Using
                 Else
                     ' Name is the prefix plus a date and time stamp. On collision the names with
@@ -481,8 +481,8 @@ Public Class FormDevice
             Dim row = GetDeviceRow(DeviceID)
             If row IsNot Nothing Then
                 If row("manid") <> Manufacturer.MICROSCAN Then
-                    Using _FormOKDialog As New FormOKDialog(My.Resources.DeviceActionNotAvailable, My.Resources.NotAvailable, MessageBoxButtons.OK)
-                        _FormOKDialog.ShowDialog(Me)
+                    Using dlg As New FormOKDialog(My.Resources.DeviceActionNotAvailable, My.Resources.NotAvailable, MessageBoxButtons.OK)
+                        dlg.ShowDialog(Me)
                     End Using
                 Else
                     strFilenameBase = prefix & Now.ToString("yyyyMMdd") & "_" & Now.ToString("HHmmss")
