@@ -404,7 +404,7 @@ Public Class FormDevice
                 row("dbactive") = 1
                 ' Only manid 1 reads serial, software and calibration date from the device
                 ' database; otherwise the values already in dd are written back.
-                If dd.manid = 1 Then GetDeviceData(dd)
+                If dd.manid = Manufacturer.MICROSCAN Then GetDeviceData(dd)
                 row("serial") = dd.serial
                 row("dbserial") = dd.dbserial
                 row("software") = dd.software
