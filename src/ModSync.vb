@@ -40,16 +40,12 @@ Module ModSync
     End Sub
 
     Public Function GetMaxReport(DeviceID As Integer) As Integer
-        Dim iMax As Integer
         Dim row As DataRow = GetDeviceRow(DeviceID)
-        iMax = SQLGetInt("Select MAX(ReportID) FROM Reports", CType(row("dbms"), DBMS), row("dbconn"))
-        Return iMax
+        Return SQLGetInt("Select MAX(ReportID) FROM Reports", CType(row("dbms"), DBMS), row("dbconn"))
     End Function
 
     Public Function GetMaxReportDash(DeviceID As Integer) As Integer
-        Dim iMax As Integer
-        iMax = SQLGetInt("Select MAX(ReportID) FROM Reports WHERE DeviceID = " & DeviceID.ToString)
-        Return iMax
+        Return SQLGetInt("Select MAX(ReportID) FROM Reports WHERE DeviceID = " & DeviceID.ToString)
     End Function
 
     Public Function SyncDevices()
