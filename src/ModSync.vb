@@ -71,10 +71,10 @@ Module ModSync
         Dim row As DataRow = GetDeviceRow(DeviceID)
 
         If row Is Nothing Then Return 0
-        If row("typ") <> 1 Then Return 0
+        If row("typ") <> Devicetyp.Verifier Then Return 0
 
         If row("manid") = Manufacturer.Axicon Then
-            If row("DevId") = 12 Then
+            If row("DevId") = DeviceType.BS15500 Then
                 iImport = AxiconRead2D(DeviceID, Path.Combine(New String() {row("syncpath")}))
                 AxiconReportInsert2D(DeviceID)
             Else
