@@ -50,7 +50,7 @@ Module ModREAreports
     Public Function REARead(DeviceID As Integer, CSVFilename As String)
         Dim lines() As String
         Dim fields() As String
-        Dim num As Integer
+        Dim lineCount As Integer
 
         Dim currid As String = ""
         Dim currfrom As Integer
@@ -73,8 +73,8 @@ Module ModREAreports
             'read all lines into array lines
             lines = System.IO.File.ReadAllLines(CSVFilename, System.Text.Encoding.UTF8)
 
-            num = lines.Length
-            If num > 1 Then
+            lineCount = lines.Length
+            If lineCount > 1 Then
 
                 GetREASQLConn(ModSQL.GetDeviceRow(DeviceID).Item("dbconn"))
 
@@ -85,7 +85,7 @@ Module ModREAreports
                 End If
 
                 Dim i As Integer
-                For i = 1 To num - 1
+                For i = 1 To lineCount - 1
                     SplitCSVLine(fields, lines(i), ";", True)
 
                     If fields.Length >= 233 Then
@@ -139,7 +139,7 @@ insertnew:
 
                 'save last report which is not yet written
                 If currid.Length > 0 Then
-                    currrepid = REAReportInsertRow(num - 1, lines, currfrom, currto, DeviceID)
+                    currrepid = REAReportInsertRow(lineCount - 1, lines, currfrom, currto, DeviceID)
                     If currrepid > 0 Then Recs = Recs + 1 Else failed = True
                     currid = ""
                 End If
