@@ -371,7 +371,7 @@ insertnew:
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 4, "Decoded text", fields(14 + vinc), DeviceID)
         If fields(82 + vinc).Trim <> String.Empty Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 5, "Xdim", Rmin.ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 7, "Min Reflect", PassFailTest(decodedCW <= 0.5 * Rmax), DeviceID)
-        SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 8, "Minimum EC", PassFailTest(CInt(Rg) >= 15), DeviceID)
+        SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 8, "Minimum EC", PassFailTest(Rg >= 15), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 9, "Decode", PassFailTest(fields(35 + vinc) = "4"), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 11, "Contrast", contrast.ToString("0.0") & " " & contrastprz.ToString & "%", DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 12, "Modulation", modulation.ToString("0.0") & " " & modulationprz.ToString & "%", DeviceID)
@@ -449,7 +449,7 @@ insertnew:
             SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 5, "Xdim", (vald / 1000).ToString("G3", System.Globalization.CultureInfo.CurrentUICulture) & " mm", DeviceID)
         End If
         If fields(49 + vinc).Trim.Length > 0 Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 7, "Min Reflect", PassFailTest(fields(49 + vinc) = "4"), DeviceID)
-        If Integer.TryParse(fields(46 + vinc), val) Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 8, "Minimum EC", PassFailTest(CInt(val) >= 15), DeviceID)
+        If Integer.TryParse(fields(46 + vinc), val) Then SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 8, "Minimum EC", PassFailTest(val >= 15), DeviceID)
         SQLStmt = SQLStmt & REAReportDataValueInsert(RepID, 2, 9, "Decode", PassFailTest(fields(35 + vinc) = "4"), DeviceID)
         SQLStmt = SQLStmt & REAReportDataMeasureInsert(RepID, 2, 11, "Contrast", fields(37 + vinc), fields(36 + vinc), DeviceID)
         SQLStmt = SQLStmt & REAReportDataMeasureInsert(RepID, 2, 12, "Modulation", fields(39 + vinc), fields(38 + vinc), DeviceID)
