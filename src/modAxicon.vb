@@ -495,18 +495,18 @@ Module ModAxicon
         DateFormat = GetUserSetting(0, UserSections.Devices, 7, DeviceID)
         Dim culture As New Globalization.CultureInfo(GetDateLocale(DateFormat))
         Dim sqlString As String = ""
-        ' Month and day of the order key and the join as the device writes them (1: mm/dd/yyyy, else dd.mm.yyyy).
-        Dim monthday As String = If(DateFormat = 1, "SUBSTRING(a.Date,1,2), SUBSTRING(a.Date,4,2)", "SUBSTRING(a.Date,4,2), SUBSTRING(a.Date,1,2)")
+        ' Month and day of the order key and the join as the device writes them (US: mm/dd/yyyy, else dd.mm.yyyy).
+        Dim monthday As String = If(DateFormat = DateLocale.US, "SUBSTRING(a.Date,1,2), SUBSTRING(a.Date,4,2)", "SUBSTRING(a.Date,4,2), SUBSTRING(a.Date,1,2)")
         sqlString = "SELECT a.*, CONCAT(substring(a.Date,7,4), " & monthday & ", SUBSTRING(a.time,1,2), SUBSTRING(a.Time,4,2), SUBSTRING(a.Time,7,2)) AS orderdate FROM axicon AS a LEFT JOIN Reports AS r "
         If (insertDB("dbms") = DBMS.MSSQL) Then
-            If DateFormat = 1 Then
+            If DateFormat = DateLocale.US Then
                 sqlString = sqlString & " ON r.LclTime = CONVERT(DATETIME, CONCAT(CONVERT(CHAR ,CONVERT(DATE, a.Date,101)),a.Time)) "
             Else
                 sqlString = sqlString & " ON r.LclTime = CONVERT(DATETIME, CONCAT(CONVERT(CHAR ,CONVERT(DATE, a.Date,104)),a.Time)) "
             End If
 
         Else
-            sqlString = sqlString & " ON r.LclTime = timestamp(str_to_date(concat(a.Date,' ',a.Time),'" & If(DateFormat = 1, "%m/%d/%Y", "%d.%m.%Y") & " %H:%i:%s')) "
+            sqlString = sqlString & " ON r.LclTime = timestamp(str_to_date(concat(a.Date,' ',a.Time),'" & If(DateFormat = DateLocale.US, "%m/%d/%Y", "%d.%m.%Y") & " %H:%i:%s')) "
         End If
 
         sqlString = sqlString & " WHERE r.LclTime IS NULL AND a.date <> '' AND a.time <> ''"
