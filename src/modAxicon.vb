@@ -340,9 +340,7 @@ Module ModAxicon
         SQL &= AxiconReportDataValueInsert(RepRow.Item("ReportID"), 9, 49, "Color", "0", DeviceID)
         insertDB = GetDeviceRow(DeviceID)
 
-        Dim i As Object
-        i = SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
-        Return i
+        Return SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
     End Function
 
     Public Function AxiconRead(ByVal DeviceID As Integer, ByVal CSVFilename As String) As Object
@@ -398,9 +396,7 @@ Module ModAxicon
                 "Select i.* FROM import As i " & _
                 "LEFT JOIN axicon As a On a.Date=i.Date And a.Time = i.Time " & _
                 "WHERE a.code Is NULL AND i.date <> '' AND i.time <> ''"
-        Dim i As Object
-        i = SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
-        Return i
+        Return SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
     End Function
 
     Public Function AxiconInsert(ByVal v() As String, ByVal DeviceID As Integer) As Integer
@@ -633,9 +629,7 @@ Module ModAxicon
         Dim insertDB As DataRow
         insertDB = GetDeviceRow(DeviceID)
 
-        Dim i As Object
-        i = SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
-        Return i
+        Return SQLExec(SQL, insertDB("dbms"), insertDB("dbconn"))
     End Function
 
     Function AxiconReportDataValueInsert(ByVal id As Integer, ByVal category As Integer, ByVal sequence As Integer, ByVal ParameterName As String, ByVal ParameterValue As String, ByVal DeviceID As Integer) As String
