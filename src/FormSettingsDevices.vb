@@ -116,7 +116,7 @@ Public Class FormSettingsDevices
         ' Key 5 marks the sync user, 4 the export flag and 6 the export name. If several users
         ' carry key 5, the last one in dtusers ends up selected.
         For Each row In dtusers.Rows
-            If StrBool(GetUserSetting(row("Id"), UserSections.Devices, 5, MyRow("id"))) Then
+            If StrBool(GetUserSetting(row("Id"), UserSections.Devices, DeviceSection.Synchro, MyRow("id"))) Then
                 lblSynchroCheck.Text = "X"
                 cbSynchroUser.SelectedValue = row("Id")
                 cbSynchroUser.Visible = True
@@ -124,9 +124,9 @@ Public Class FormSettingsDevices
                 lblExportCheck.Visible = True
                 tbExportName.Visible = True
             End If
-            If StrBool(GetUserSetting(row("Id"), UserSections.Devices, 4, MyRow("id"))) Then
+            If StrBool(GetUserSetting(row("Id"), UserSections.Devices, DeviceSection.Export, MyRow("id"))) Then
                 lblExportCheck.Text = "X"
-                tbExportName.Text = GetUserSetting(row("Id"), UserSections.Devices, 6, MyRow("id"))
+                tbExportName.Text = GetUserSetting(row("Id"), UserSections.Devices, UserKeys.Export, MyRow("id"))
                 ' An empty export name is shown as strExportName and is saved that way unless
                 ' changed.
                 If tbExportName.Text.Length = 0 Then
@@ -161,18 +161,18 @@ Public Class FormSettingsDevices
         ' Every user's sync and export flags are cleared first, so afterwards at most the one user
         ' chosen in cbSynchroUser holds them.
         For Each row In dtusers.Rows
-            SetUserSetting(row("Id"), UserSections.Devices, 5, MyRow("id"), BoolStr(False))
-            SetUserSetting(row("Id"), UserSections.Devices, 4, MyRow("id"), BoolStr(False))
+            SetUserSetting(row("Id"), UserSections.Devices, DeviceSection.Synchro, MyRow("id"), BoolStr(False))
+            SetUserSetting(row("Id"), UserSections.Devices, DeviceSection.Export, MyRow("id"), BoolStr(False))
         Next
         ' Export is stored only for the sync user. With sync unchecked, the export flag stays
         ' cleared whatever lblExportCheck shows.
         If lblSynchroCheck.Text = "X" Then
-            SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, 5, MyRow("id"), BoolStr(True))
+            SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, DeviceSection.Synchro, MyRow("id"), BoolStr(True))
             If lblExportCheck.Text = "X" Then
-                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, 4, MyRow("id"), BoolStr(True))
-                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, 6, MyRow("id"), tbExportName.Text)
+                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, DeviceSection.Export, MyRow("id"), BoolStr(True))
+                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, UserKeys.Export, MyRow("id"), tbExportName.Text)
             Else
-                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, 4, MyRow("id"), BoolStr(False))
+                SetUserSetting(cbSynchroUser.SelectedValue, UserSections.Devices, DeviceSection.Export, MyRow("id"), BoolStr(False))
             End If
         End If
         Call GetSynchroUpdate()
