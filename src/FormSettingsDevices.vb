@@ -195,16 +195,13 @@ Public Class FormSettingsDevices
     End Sub
 
     Public Function CheckInput() As Boolean
-        Dim ret As Boolean = True
-        Return ret
+        Return True
     End Function
 
     Public Function DeviceTyp() As Integer
-        Dim ret As Integer
         ' Backslashes and single quotes are doubled so the name stays inside the SQL string
         ' literal.
-        ret = SQLGetInt("SELECT Id FROM devicetyp WHERE name = '" & tbTyp.Text.Trim.Replace("\", "\\").Replace("'", "''") & "'", DBMS.None, "")
-        Return ret
+        Return SQLGetInt("SELECT Id FROM devicetyp WHERE name = '" & tbTyp.Text.Trim.Replace("\", "\\").Replace("'", "''") & "'", DBMS.None, "")
     End Function
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
