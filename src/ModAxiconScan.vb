@@ -63,14 +63,14 @@ Module ModAxiconScan
                 End If
                 i = cutline
                 Dim j As Integer = 0
-                Dim t2() As String
+                Dim tokens() As String
                 Do While i < lines.Count
                     If lines(i).Length > 3 Then
                         ' Sample data ends at the next tag line, where '=' is the fourth
                         ' character.
                         If lines(i).Substring(3, 1) = "=" Then Exit Do
-                        t2 = lines(i).Split(" ")
-                        For Each u As String In t2
+                        tokens = lines(i).Split(" ")
+                        For Each u As String In tokens
                             If u.Length = 4 Then
                                 ' Every four-character token is read as one hexadecimal sample.
                                 points(j) = Convert.ToInt32(u, 16)
