@@ -208,8 +208,8 @@ Public Class FormDevice
             dp.NextService.Text = My.Resources.NoServiceInterval
         End If
 
-        dp.PanelSurface.BackColor = GetDeviceBackColor(1, False)
-        dp.SetForeColor(GetDeviceForeColor(1, False))
+        dp.PanelSurface.BackColor = GetDeviceBackColor(Dbdevactive.Active, False)
+        dp.SetForeColor(GetDeviceForeColor(Dbdevactive.Active, False))
 
         dp.Selected = False
         dp.active = (row("active") = 1)
@@ -270,18 +270,18 @@ Public Class FormDevice
                     UpdateDevicePanel(devicepanels(idx), row)
                     If row("dbactive") = 1 Then
                         devicepanels(idx).db = True
-                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(1, True)
+                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(Dbdevactive.Active, True)
                         devicepanels(idx).ProgressBar1.Visible = False
                         devicepanels(idx).Reports.Text = SQLGetInt("SELECT COUNT(ReportID) FROM Reports WHERE DeviceID = " & id.ToString, DBMS.None, "")
                     End If
                     If row("dbactive") = 0 Then
                         devicepanels(idx).db = False
-                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(0, True)
+                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(Dbdevactive.Inactive, True)
                         devicepanels(idx).Reports.Text = ""
                     End If
                     If row("dbactive") = -1 Then
                         devicepanels(idx).db = False
-                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(-1, True)
+                        devicepanels(idx).DevicePicture.BackColor = GetDeviceBackColor(Dbdevactive.Stored, True)
                         devicepanels(idx).ProgressBar1.Visible = False
                         devicepanels(idx).Reports.Text = ""
                     End If
