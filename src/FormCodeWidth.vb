@@ -1168,7 +1168,7 @@ Public Class FormCodeWidth
             ' Worked example at X 0.339 mm, ratio 2.5 and 300 dpi: the wide element is 0.8475 mm =
             ' 10.01 dots, rounded to 10. The deviation is 0.01 dot ≈ 0.001 mm, so column 6 turns
             ' green.
-            myDots = myToleranz / 25.4 * dpi
+            myDots = myToleranz / inch * dpi
             myDotsAbgerundet = Math.Round(myDots)
 
             myItem = New ListViewItem(myVarBar.ToString("#0.00"))
@@ -1178,7 +1178,7 @@ Public Class FormCodeWidth
             myItem.SubItems.Add(myDots.ToString("#0.0"))
             myItem.SubItems.Add(myDotsAbgerundet.ToString("#0.0"))
             myItem.SubItems.Add(Math.Abs(myDots - myDotsAbgerundet).ToString("#0.0"))
-            myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * 25.4 / dpi).ToString("#0.000"))
+            myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * inch / dpi).ToString("#0.000"))
             ListViewModuls.Items.Add(myItem)
             ' This is an exact Double comparison. A ratio such as 2.55 selects no row, and ITFCalc
             ' and Code39Calc then fall back to not recommended.
@@ -1202,7 +1202,7 @@ Public Class FormCodeWidth
         For i As Integer = 2 To 4
 
             myToleranz = i * xmodul
-            myDots = myToleranz / 25.4 * dpi
+            myDots = myToleranz / inch * dpi
             myDotsAbgerundet = Math.Round(myDots)
 
             myItem = New ListViewItem(i.ToString("#0.00"))
@@ -1212,7 +1212,7 @@ Public Class FormCodeWidth
             myItem.SubItems.Add(myDots.ToString("#0.0"))
             myItem.SubItems.Add(myDotsAbgerundet.ToString("#0.0"))
             myItem.SubItems.Add(Math.Abs(myDots - myDotsAbgerundet).ToString("#0.0"))
-            myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * 25.4 / dpi).ToString("#0.000"))
+            myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * inch / dpi).ToString("#0.000"))
             ListViewModuls.Items.Add(myItem)
         Next
         ListViewModuls.EndUpdate()
@@ -1283,7 +1283,7 @@ Public Class FormCodeWidth
         ' One row for a single module. At X 0.339 mm and 300 dpi this is 4.0 dots, rounded to 4,
         ' with a deviation of 0.0 dot.
         myToleranz = x * xmodul
-        myDots = myToleranz / 25.4 * dpi
+        myDots = myToleranz / inch * dpi
         myDotsAbgerundet = Math.Round(myDots)
 
         myItem = New ListViewItem(x.ToString("#0.0"))
@@ -1292,7 +1292,7 @@ Public Class FormCodeWidth
         myItem.SubItems.Add(myDots.ToString("#0.0"))
         myItem.SubItems.Add(myDotsAbgerundet.ToString("#0.0"))
         myItem.SubItems.Add(Math.Abs(myDots - myDotsAbgerundet).ToString("#0.0"))
-        myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * 25.4 / dpi).ToString("#0.000"))
+        myItem.SubItems.Add((Math.Abs(myDots - myDotsAbgerundet) * inch / dpi).ToString("#0.000"))
         ListViewXModul.Items.Add(myItem)
         If ListViewXModul.Items.Count > 0 Then
             ListViewXModul.Items(0).Selected = True
@@ -1323,12 +1323,12 @@ Public Class FormCodeWidth
         ListViewDots.BeginUpdate()
         ListViewDots.Items.Clear()
         'dot
-        first = CInt(Math.Max(0.1 * dpi / 25.4, 1))
-        last = CInt(1.5 * dpi / 25.4)
+        first = CInt(Math.Max(0.1 * dpi / inch, 1))
+        last = CInt(1.5 * dpi / inch)
         ' The single-dot row always comes first, so the list is never empty and row 0 can always
         ' be selected.
         myItem = New ListViewItem(1.ToString("#0"))
-        myItem.SubItems.Add(((25.4) / dpi).ToString("#0.000"))
+        myItem.SubItems.Add((inch / dpi).ToString("#0.000"))
         ListViewDots.Items.Add(myItem)
 
 
@@ -1337,7 +1337,7 @@ Public Class FormCodeWidth
         If first = 1 Then
             For x = 2 To 15
                 myItem = New ListViewItem(x.ToString("#0"))
-                myItem.SubItems.Add(((x * 25.4) / dpi).ToString("#0.000"))
+                myItem.SubItems.Add(((x * inch) / dpi).ToString("#0.000"))
                 ListViewDots.Items.Add(myItem)
             Next
         End If
@@ -1345,7 +1345,7 @@ Public Class FormCodeWidth
         If first > 1 And first <= 10 Then
             While x < last
                 myItem = New ListViewItem(x.ToString("#0"))
-                myItem.SubItems.Add(((x * 25.4) / dpi).ToString("#0.000"))
+                myItem.SubItems.Add(((x * inch) / dpi).ToString("#0.000"))
                 ListViewDots.Items.Add(myItem)
                 '1 zu entsprechend der genauigkeit
                 x = x + first
@@ -1358,8 +1358,8 @@ Public Class FormCodeWidth
                 ' The dot label is rounded for display, and the mm column uses Math.Round of the
                 ' same count, so both describe a whole-dot width. Example at 3000 dpi with x = 1:
                 ' 11.8 shows as "12", and 12 × 25.4 / 3000 gives 0.102 mm.
-                myItem = New ListViewItem(((x * 0.1 * dpi / 25.4).ToString("#0")))
-                myItem.SubItems.Add(((Math.Round(x * 0.1 * dpi / 25.4) * 25.4 / dpi).ToString("#0.000")))
+                myItem = New ListViewItem(((x * 0.1 * dpi / inch).ToString("#0")))
+                myItem.SubItems.Add(((Math.Round(x * 0.1 * dpi / inch) * inch / dpi).ToString("#0.000")))
                 ListViewDots.Items.Add(myItem)
             Next
         End If
@@ -1501,11 +1501,11 @@ Public Class FormCodeWidth
         If e.RowIndex = 0 And e.ColumnIndex = 1 Then
             dpi = Convert.ToDouble(dgvDPI.Rows(0).Cells(1).Value)
             ' Size of one dot in mm, e.g. 0.085 at 300 dpi.
-            dgvDPI.Rows(1).Cells(1).Value = (25.4 / Convert.ToDouble(dgvDPI.Rows(0).Cells(1).Value)).ToString("#0.000")
+            dgvDPI.Rows(1).Cells(1).Value = (inch / Convert.ToDouble(dgvDPI.Rows(0).Cells(1).Value)).ToString("#0.000")
             ListDotsFill()
             ' ListDotsFill has just selected row 0 (1 dot), so a DPI change resets X to one dot:
             ' at 300 dpi that is 25.4 / 300 ≈ 0.085 mm.
-            xmodul = Math.Round(CDbl(ListViewDots.SelectedItems(0).SubItems(0).Text) * 25.4 / dpi, 3, MidpointRounding.AwayFromZero)
+            xmodul = Math.Round(CDbl(ListViewDots.SelectedItems(0).SubItems(0).Text) * inch / dpi, 3, MidpointRounding.AwayFromZero)
             SetXModul()
             ListModulFill()
             ListXModulFill()
@@ -1599,7 +1599,7 @@ Public Class FormCodeWidth
     Private Sub ListViewDots_Click(sender As Object, e As EventArgs) Handles ListViewDots.Click
         If ListViewDots.SelectedItems.Count = 1 Then
             'gefundenen Wert in Codegrid uebernehmen
-            xmodul = Math.Round(CDbl(ListViewDots.SelectedItems(0).SubItems(0).Text) * 25.4 / dpi, 3, MidpointRounding.AwayFromZero)
+            xmodul = Math.Round(CDbl(ListViewDots.SelectedItems(0).SubItems(0).Text) * inch / dpi, 3, MidpointRounding.AwayFromZero)
             SetXModul()
         End If
     End Sub

@@ -321,7 +321,7 @@ Module ModValidateReport
 
         ' This is about 11.81 px per mm. The 2200 px width is about 186 mm, and the 106 mm height
         ' becomes 1252 px.
-        resizeFactor = 300 / 25.4 ' Scaling in mm at 300 dpi
+        resizeFactor = 300 / inch ' Scaling in mm at 300 dpi
 
         Dim mybmp As New Bitmap(2200, Convert.ToInt32(106 * resizeFactor))
         Dim g As Graphics = Graphics.FromImage(mybmp)
